@@ -1,0 +1,60 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' Plays the user: runs a test on a UI thread of its own, answers each window the program opens
+''' with the next scripted step and keeps the text of every message box.
+''' </summary>
+Public Class Robot
+    Private ReadOnly steps As New Queue(Of Object)
+    Private ReadOnly seen As New HashSet(Of Form)
+    Public ReadOnly Messages As New List(Of String)
+
+    ''' <summary>A MsgBoxResult answers a message box; an Action(Of Form) is done on another window.</summary>
+    Public Sub New(ParamArray answers() As Object)
+        For Each answer In answers
+            steps.Enqueue(answer)
+        Next
+    End Sub
+
+    Public Sub Run(ByVal body As Action)
+        Dim failure As Exception = Nothing
+        Dim ui As New Thread(
+            Sub()
+                Using timer As New System.Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler timer.Tick, AddressOf Tick
+                    timer.Start()
+                    Try
+                        body()
+                    Catch ex As Exception
+                        failure = ex
+                    End Try
+                End Using
+            End Sub)
+        ui.SetApartmentState(ApartmentState.STA)
+        ui.Start()
+        If Not ui.Join(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("UI stuck; messages: " & String.Join(" / ", Messages))
+        If failure IsNot Nothing Then Throw New Exception(failure.Message & "; messages: " & String.Join(" / ", Messages), failure)
+        If steps.Count > 0 Then Throw New Exception(steps.Count & " steps left; messages: " & String.Join(" / ", Messages))
+    End Sub
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not form.Visible OrElse seen.Contains(form) Then Continue For
+            Dim isMessage As Boolean = form.GetType().Name = "MessageBoxForm"
+            ' A window is taken only by a step of its kind, so a form still loading waits for its messages.
+            If steps.Count > 0 AndAlso isMessage <> (TypeOf steps.Peek() Is MsgBoxResult) Then Continue For
+            seen.Add(form)
+            If isMessage Then
+                Messages.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)))
+            End If
+            If steps.Count = 0 Then
+                If isMessage Then form.DialogResult = DialogResult.Cancel
+            ElseIf isMessage Then
+                form.DialogResult = CType(CInt(steps.Dequeue()), DialogResult)
+            Else
+                form.BeginInvoke(steps.Dequeue(), form)
+            End If
+        Next
+    End Sub
+End Class
