@@ -557,7 +557,7 @@ L_ERR:
     '
     '   備考：  なし
     '--------------------------------------------------------------------------------
-    Private Function lofncSelectComboList(ByRef obCombo As ComboBox, ByRef wkCode As String) As Boolean
+    Private Function lofncSelectComboList(ByRef obCombo As ComboBox, ByVal wkCode As String) As Boolean
 
         On Error GoTo L_ERR
 

@@ -982,7 +982,7 @@ Cmd_End_Click_err:
 	''' when there is none, equals wkCode. It returns False and leaves the selection unchanged when
 	''' wkCode is blank or nothing matches.
 	''' </summary>
-	Private Function lofncSelectComboList(ByRef obCombo As System.Windows.Forms.ComboBox, ByRef wkCode As String) As Boolean
+	Private Function lofncSelectComboList(ByRef obCombo As System.Windows.Forms.ComboBox, ByVal wkCode As String) As Boolean
 		'**************************************************************************
 		'
 		'   機能

@@ -21,6 +21,8 @@ Public Class Robot
         Dim failure As Exception = Nothing
         Dim ui As New Thread(
             Sub()
+                Dim onError As Threading.ThreadExceptionEventHandler = Sub(o, e) failure = e.Exception
+                AddHandler Application.ThreadException, onError
                 Using timer As New System.Windows.Forms.Timer With {.Interval = 50}
                     AddHandler timer.Tick, AddressOf Tick
                     timer.Start()
@@ -30,11 +32,12 @@ Public Class Robot
                         failure = ex
                     End Try
                 End Using
+                RemoveHandler Application.ThreadException, onError
             End Sub)
         ui.SetApartmentState(ApartmentState.STA)
         ui.Start()
         If Not ui.Join(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("UI stuck; messages: " & String.Join(" / ", Messages))
-        If failure IsNot Nothing Then Throw New Exception(failure.Message & "; messages: " & String.Join(" / ", Messages), failure)
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString() & "; messages: " & String.Join(" / ", Messages), failure)
         If steps.Count > 0 Then Throw New Exception(steps.Count & " steps left; messages: " & String.Join(" / ", Messages))
     End Sub
 

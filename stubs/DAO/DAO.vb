@@ -87,7 +87,9 @@ Public Class Database
         Connection.Open()
     End Sub
 
+    ''' <summary>Name is a query, or a table's name for all of its rows.</summary>
     Public Function OpenRecordset(ByVal Name As String, Optional ByVal Type As RecordsetTypeEnum = RecordsetTypeEnum.dbOpenDynaset) As Recordset
+        If Not Name.Trim().Contains(" ") Then Name = "SELECT * FROM [" & Name.Trim() & "]"
         Return New Recordset(Me, Translate(Name), Type = RecordsetTypeEnum.dbOpenDynaset)
     End Function
 
