@@ -17,7 +17,7 @@ CREATE TABLE T_割合 (code INT, name TEXT);
 CREATE TABLE T_診療科 (code INT, name TEXT);
 CREATE TABLE T_機関種別 (code INT, name TEXT);
 
-INSERT INTO T_設定 (path, Ver) VALUES ('', 1.12);
+INSERT INTO T_設定 (type, path, Ver) VALUES (0, '', 1.12);
 INSERT INTO T_市町村 VALUES (1, '鹿児島市'), (2, '鹿屋市'), (3, '枕崎市'), (4, '阿久根市'), (5, '出水市'),
   (6, '伊佐市'), (7, '指宿市'), (8, '西之表市'), (9, '垂水市'), (10, '薩摩川内市'), (50, '屋久島町'),
   (51, '南九州市'), (52, '姶良市');

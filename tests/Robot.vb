@@ -35,19 +35,29 @@ Public Class Robot
                 RemoveHandler Application.ThreadException, onError
             End Sub)
         ui.SetApartmentState(ApartmentState.STA)
+        ui.IsBackground = True
         ui.Start()
         If Not ui.Join(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("UI stuck; messages: " & String.Join(" / ", Messages))
         If failure IsNot Nothing Then Throw New Exception(failure.ToString() & "; messages: " & String.Join(" / ", Messages), failure)
         If steps.Count > 0 Then Throw New Exception(steps.Count & " steps left; messages: " & String.Join(" / ", Messages))
     End Sub
 
+    ''' <summary>A window hidden and shown again (a dialog reopened) is a new step.</summary>
+    Private Sub Hidden(ByVal sender As Object, ByVal e As EventArgs)
+        Dim form As Form = CType(sender, Form)
+        If form.Visible Then Return
+        seen.Remove(form)
+        RemoveHandler form.VisibleChanged, AddressOf Hidden
+    End Sub
+
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
-        For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            If Not form.Visible OrElse seen.Contains(form) Then Continue For
+        For Each form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToArray()
+            If seen.Contains(form) Then Continue For
             Dim isMessage As Boolean = form.GetType().Name = "MessageBoxForm"
             ' A window is taken only by a step of its kind, so a form still loading waits for its messages.
             If steps.Count > 0 AndAlso isMessage <> (TypeOf steps.Peek() Is MsgBoxResult) Then Continue For
             seen.Add(form)
+            AddHandler form.VisibleChanged, AddressOf Hidden
             If isMessage Then
                 Messages.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)))
             End If
