@@ -17,7 +17,7 @@ Public Module Db
     End Sub
 
     ''' <summary>Settings of type 1 with the billing month 平成24年6月 stored.</summary>
-    Public Const Settings As String = "UPDATE T_設定 SET type = 1, kencd = '46', tencd = '1', no = '1234567', name = 'テスト医院', insurance = 1, hospitalization = 2, treatment = 10, request = '2012-06-01 00:00:00';"
+    Public Const Settings As String = "UPDATE T_設定 SET type = 1, kencd = '46', tencd = '1', no = '1234560', name = 'テスト医院', insurance = 1, hospitalization = 2, treatment = 10, request = '2012-06-01 00:00:00';"
 
     Public Sub Exec(ByVal sql As String, Optional ByVal file As String = "Medic_ins.mdb")
         Using connection As New SqliteConnection("Data Source=" & PathOf(file))

@@ -1,0 +1,46 @@
+Imports Xunit
+
+''' <summary>Job 7: ＣＳＶ出力 from the menu.</summary>
+Public Class CsvTests
+    <Fact>
+    Public Sub ClaimsOfTheBillingMonthAreWritten()
+        Dim folder As String = Db.PathOf("csv"), chosen As String = Db.PathOf("csv2")
+        For Each path In {folder, chosen}
+            If IO.Directory.Exists(path) Then IO.Directory.Delete(path, True)
+            IO.Directory.CreateDirectory(path)
+        Next
+        Db.Fresh(Db.Settings & ReportTests.Claims & "UPDATE T_設定 SET path = '" & folder & "';")
+        Dim shown As String = Nothing
+        Dim robot As New Robot(
+            New Action(Of Form)(Sub(menu)
+                                    CType(menu, Frm_Menu).Cmd_Csv.PerformClick()
+                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
+                                End Sub),
+            New Action(Of Form)(Sub(form)
+                                    With CType(form, Frm_Csv)
+                                        shown = .Txt_Path.Text
+                                        .Cmd_Reference.PerformClick()
+                                        shown &= "," & .Txt_Path.Text
+                                        .Cmd_Reg.PerformClick()
+                                        Db.Exec("UPDATE T_データ SET total = 0")
+                                        .Cmd_Reg.PerformClick()
+                                        .Cmd_End.PerformClick()
+                                    End With
+                                End Sub),
+            New Action(Of Form)(Sub(dialog)
+                                    ' The save dialog: another folder and another name, then 保存.
+                                    Dim sfd As Object = CType(Application.OpenForms.OfType(Of Frm_Csv).First(), Frm_Csv).sfd
+                                    Dim field = Function(name As String) GetType(FileDialog).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(sfd)
+                                    CType(field("fileNameComboBox"), Control).Text = IO.Path.Combine(chosen, "OTHER.CSV")
+                                    CType(field("openSaveButton"), Button).PerformClick()
+                                End Sub),
+            MsgBoxResult.Ok, MsgBoxResult.Ok, MsgBoxResult.Ok)
+        robot.Run(Sub() Application.Run(New Frm_Menu))
+        Assert.Equal(folder & "\4611234560-2-2405.CSV," & chosen & "\4611234560-2-2405.CSV", shown)
+        Assert.Equal({"ＣＳＶファイル名(4611234560-2-2405.CSV)は変更できません。", "ＣＳＶ出力終了しました。" & vbCr, "該当データがありません。"}, robot.Messages)
+        Assert.Equal({"1,42405,4611234560,2,1,""テスト医院""",
+                      "2,4611234560,11,42405,6,2,000012345,""山田花子"",3550401,1,06123456,2,3,,1234,3700,42405,12,"},
+                     IO.File.ReadAllLines(IO.Path.Combine(chosen, "4611234560-2-2405.CSV")))
+        Assert.Equal({chosen}, Db.Rows("SELECT path FROM T_設定"))
+    End Sub
+End Class
