@@ -1289,7 +1289,7 @@ PrgExit:
         If wkErrKind = 1 Then 'ロジック上のエラー
             ' Kind 1 writes the raw line loRec. A leading "!" makes the "@" placeholders fill from
             ' the left.
-            wkInfo = VB6.Format(loFileName, "!@@@@@@@@@@@@@@@@@@@@@@") & "/エラー/" & VB6.Format(wkErrItem, "!@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@") & "/" & loRec
+            wkInfo = VB6.Format(loFileNM, "!@@@@@@@@@@@@@@@@@@@@@@") & "/エラー/" & VB6.Format(wkErrItem, "!@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@@") & "/" & loRec
         ElseIf wkErrKind = 2 Then 'CSVファイルの内容エラー
             ' Header lines (type 1 or 3) and detail lines use different column layouts.
             If loString(0) = "1" Or loString(0) = "3" Then  '請求リスト(基本)
