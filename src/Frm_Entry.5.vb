@@ -58,13 +58,13 @@ Partial Friend Class Frm_Entry
         lstrDiagnosis = Txt_Diagonosis.Text & Txt_Diagonosis_Y.Text & "年" & Txt_Diagonosis_M.Text & "月"
         ' The day is fixed to 01, so both dates in the query always name the first of the month.
         ' For example, parts joining to "2003年10月" format to "2003/10" and become "2003/10/01".
-        lstrDiagnosis = Format(lstrDiagnosis, "yyyy/mm") & "/" & "01"
+        lstrDiagnosis = VB6.Format(lstrDiagnosis, "yyyy/mm") & "/" & "01"
 		
 		'受診者番号
 		lstrRecipient = Replace(Trim(Txt_Recipient.Text), "'", "''")
 		
 		'要求年月
-		lstrRequest = Format(Txt_Request.Text, "yyyy/mm") & "/" & "01"
+		lstrRequest = VB6.Format(Txt_Request.Text, "yyyy/mm") & "/" & "01"
 		
 		'------------------------------------------------------------------------------------------
 		'   該当レコードがあれば、代入する
@@ -155,7 +155,7 @@ Partial Friend Class Frm_Entry
 				If Not IsDBNull(lstrTmp) Or lstrTmp <> "" Then
 					' "ggg" yields the era name. The combo must list 平成, 昭和 and 大正 at indexes 0 to
 					' 2, and any other era leaves it unselected.
-					lstrData = Format(lstrTmp, "ggg")
+					lstrData = VB6.Format(lstrTmp, "ggg")
 					If lstrData = "平成" Then
 						Cbo_BD.SelectedIndex = 0
 					ElseIf lstrData = "昭和" Then 
@@ -166,9 +166,9 @@ Partial Friend Class Frm_Entry
 						Cbo_BD.SelectedIndex = -1
 					End If
 					' "ee" is the year within the era, not the Western year.
-					Txt_BD_Y.Text = Format(lstrTmp, "ee")
-					Txt_BD_M.Text = Format(lstrTmp, "mm")
-					Txt_BD_D.Text = Format(lstrTmp, "dd")
+					Txt_BD_Y.Text = VB6.Format(lstrTmp, "ee")
+					Txt_BD_M.Text = VB6.Format(lstrTmp, "mm")
+					Txt_BD_D.Text = VB6.Format(lstrTmp, "dd")
 				Else
 					Txt_BD_Y.Text = ""
 					Txt_BD_M.Text = ""
