@@ -1,0 +1,52 @@
+Imports Xunit
+
+''' <summary>Job 6: the branch claims of 入力 (Cmd_Link, Frm_SubEntry).</summary>
+Public Class BranchTests
+    <Fact>
+    Public Sub BranchesAreListedAddedAndLoadedForCorrection()
+        Db.Fresh(Db.Settings &
+                 "INSERT INTO T_基本 VALUES ('6', '000012346', '山田花子', '1980-04-01 00:00:00', 1, '06123459', 3, NULL, NULL);" &
+                 "INSERT INTO T_データ VALUES ('6', '000012346', '2012-05-01 00:00:00', 1, 1234, 3700, '2012-06-01 00:00:00', 1, '06123459', 2, 3, 11, NULL, NULL);" &
+                 "INSERT INTO T_データ VALUES ('6', '000012346', '2012-05-01 00:00:00', 2, 500, 1500, '2012-06-01 00:00:00', 1, '06123459', 1, 3, 10, NULL, NULL);")
+        Dim log As New List(Of String)
+        Dim entry As Frm_Entry = Nothing
+        Dim fields = Function() String.Join(",", entry.Txt_Eda.Text, entry.Lbl_EditMode.Text, entry.Cmd_Del.Enabled, entry.Txt_Name.Text, entry.Cbo_Hospitalization.Text, entry.Txt_Total.Text, entry.Txt_Payment.Text, entry.Txt_Treatment.Text)
+        Dim robot As New Robot(
+            New Action(Of Form)(Sub(menu)
+                                    CType(menu, Frm_Menu).Cmd_Entry.PerformClick()
+                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
+                                End Sub),
+            New Action(Of Form)(Sub(form)
+                                    entry = CType(form, Frm_Entry)
+                                    EntryTests.Keys(entry, "12346", "24", "05")
+                                    log.Add(entry.Txt_Eda.Text & "," & entry.Cmd_Link.Enabled)
+                                    entry.Cmd_Link.PerformClick()
+                                    log.Add(fields())
+                                    entry.Cmd_Link.PerformClick()
+                                    log.Add(fields())
+                                    entry.Cmd_Link.PerformClick()
+                                    log.Add(fields())
+                                    entry.Cmd_Del.PerformClick()
+                                    entry.Cmd_End.PerformClick()
+                                End Sub),
+            New Action(Of Form)(Sub(form)
+                                    With CType(form, Frm_SubEntry)
+                                        For i As Short = 0 To 2
+                                            log.Add(String.Join(",", .Txt_edaban(i).Visible, .Txt_edaban(i).Text, .Txt_simei(i).Text, .Txt_hoken(i).Text, .Txt_goukei(i).Text, .Txt_jiko(i).Text))
+                                        Next
+                                        .Cmd_tuika.PerformClick()
+                                    End With
+                                End Sub),
+            New Action(Of Form)(Sub(form) CType(form, Frm_SubEntry).Cmd_modoru.PerformClick()),
+            New Action(Of Form)(Sub(form) Keyboard.DoubleClick(CType(form, Frm_SubEntry).Txt_edaban(1))),
+            MsgBoxResult.Yes, MsgBoxResult.Ok, MsgBoxResult.Yes)
+        robot.Run(Sub() Application.Run(New Frm_Menu))
+        Assert.Equal({"3,True",
+                      "True,1,山田花子,06123459,1,234,3,700", "True,2,山田花子,06123459,500,1,500", "False,,,,,",
+                      "3,新規,False,山田花子,2:外来,,,10",
+                      "3,新規,False,山田花子,2:外来,,,10",
+                      "2,修正,True,山田花子,1:入院,500,1,500,10"}, log)
+        Assert.Equal("削除しました。" & vbCr, robot.Messages(1))
+        Assert.Equal({"1"}, Db.Rows("SELECT eda FROM T_データ"))
+    End Sub
+End Class
