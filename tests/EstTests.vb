@@ -28,7 +28,9 @@ Public Class EstTests
                                         red = IsRed(.Txt_No_Mark) AndAlso IsRed(.Txt_Name) AndAlso Not IsRed(.Txt_No_Pref)
                                         .Txt_No_Mark.Text = "1"
                                         .Txt_No.Text = "1234567"
-                                        .Txt_Name.Text = "テスト医院"
+                                        Keyboard.Type(.Txt_Name, "ﾃｽﾄ")
+                                        .Cbo_Insurance.Focus()
+                                        Keyboard.Type(.Txt_Name, "テスト医院")
                                         .Cbo_Insurance.SelectedIndex = 0
                                         .Cbo_Hospitalization.SelectedIndex = 1
                                         .Txt_Treatment.Text = "1"
@@ -42,7 +44,7 @@ Public Class EstTests
                                         .Cmd_Reg.PerformClick()
                                     End With
                                 End Sub),
-            MsgBoxResult.Ok, MsgBoxResult.No, MsgBoxResult.No, MsgBoxResult.Yes, MsgBoxResult.Ok,
+            MsgBoxResult.Ok, MsgBoxResult.Ok, MsgBoxResult.No, MsgBoxResult.No, MsgBoxResult.Yes, MsgBoxResult.Ok,
             New Action(Of Form)(Sub(form)
                                     With CType(form, Frm_Est)
                                         reopened = String.Join(",", .Cbo_Type.Text, .Txt_No_Pref.Text, .Txt_No_Mark.Text, .Txt_No.Text, .Txt_Name.Text, .Cbo_Insurance.Text, .Cbo_Hospitalization.Text, .Txt_Treatment.Text, .Lbl_TreatmentName.Text)
@@ -55,11 +57,12 @@ Public Class EstTests
         Assert.True(red)
         Assert.Equal("[ERR01]点数区分は必ず入力してください。　" & vbCrLf & "[ERR01]機関番号は必ず入力してください。　" & vbCrLf &
                      "[ERR01]名称は必ず入力してください。　" & vbCrLf & "[ERR01]保険種別は必ず入力してください。　" & vbCrLf, robot.Messages(2))
+        Assert.Equal("機関名は全角で入力してください" & vbCr, robot.Messages(3))
         Assert.Equal("9,,1,小児科", lookup)
-        Assert.StartsWith("機関番号が間違っています。", robot.Messages(3))
-        Assert.StartsWith("機関番号が変更されたので", robot.Messages(4))
+        Assert.StartsWith("機関番号が間違っています。", robot.Messages(4))
+        Assert.StartsWith("機関番号が変更されたので", robot.Messages(5))
         Assert.Equal(1, kept)
-        Assert.Equal("登録が完了しました。" & vbCr, robot.Messages(6))
+        Assert.Equal("登録が完了しました。" & vbCr, robot.Messages(7))
         Assert.Empty(Db.Rows("SELECT * FROM T_データ"))
         Assert.Equal({"1|46|1|1234560||テスト医院|1|2|11"}, Db.Rows("SELECT type, kencd, tencd, no, eda, name, insurance, hospitalization, treatment FROM T_設定"))
         Assert.Equal("1:医療機関,46,1,1234560,テスト医院,1:社保,2:外来,11,小児科", reopened)
