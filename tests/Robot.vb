@@ -9,6 +9,7 @@ Public Class Robot
     Private ReadOnly steps As New Queue(Of Object)
     Private ReadOnly seen As New HashSet(Of Form)
     Public ReadOnly Messages As New List(Of String)
+    Private stopped As Boolean
 
     ''' <summary>A MsgBoxResult answers a message box; an Action(Of Form) is done on another window.</summary>
     Public Sub New(ParamArray answers() As Object)
@@ -41,7 +42,7 @@ Public Class Robot
         ui.SetApartmentState(ApartmentState.STA)
         ui.IsBackground = True
         ui.Start()
-        If Not ui.Join(TimeSpan.FromSeconds(60)) Then Throw New TimeoutException("UI stuck; messages: " & String.Join(" / ", Messages))
+        If Not ui.Join(TimeSpan.FromSeconds(60)) Then stopped = True : Throw New TimeoutException("UI stuck; messages: " & String.Join(" / ", Messages))
         If failure IsNot Nothing Then Throw New Exception(failure.ToString() & "; messages: " & String.Join(" / ", Messages), failure)
         If steps.Count > 0 Then Throw New Exception(steps.Count & " steps left; messages: " & String.Join(" / ", Messages))
     End Sub
@@ -55,7 +56,9 @@ Public Class Robot
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
-        For Each form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).ToArray()
+        If stopped Then Return
+        ' Only the windows of this robot's own thread.
+        For Each form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso Not f.InvokeRequired).ToArray()
             ' Mono's finalizer of a form fails once its font is gone, and that ends the test run.
             GC.SuppressFinalize(form)
             If seen.Contains(form) Then Continue For
