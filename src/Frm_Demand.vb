@@ -372,8 +372,8 @@ L_ERR:
 
         ' &H80000005 is the OLE form of the system Window colour, which clears the red error
         ' marking.
-        Txt_Year.BackColor = ColorTranslator.FromOle(&H80000005)
-        Txt_Month.BackColor = ColorTranslator.FromOle(&H80000005)
+        Txt_Year.BackColor = FromOleColor(&H80000005)
+        Txt_Month.BackColor = FromOleColor(&H80000005)
 
         ' Replaces the cleared values with the stored billing month when one exists.
         Call lofncSearchData()

@@ -516,20 +516,20 @@ PROC_ERR:
 		Cmd_Reg.Enabled = wkFlg
 		Cmd_Can.Enabled = wkFlg
 		
-		Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Cbo_BD.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Cbo_Insurance.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_InsuranceNo.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Cbo_Hospitalization.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_Rate.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_Total.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_Payment.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_Treatment.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-		Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
+		Txt_Name.BackColor = FromOleColor(wkColor)
+		Cbo_BD.BackColor = FromOleColor(wkColor)
+		Txt_BD_Y.BackColor = FromOleColor(wkColor)
+		Txt_BD_M.BackColor = FromOleColor(wkColor)
+		Txt_BD_D.BackColor = FromOleColor(wkColor)
+		Cbo_Insurance.BackColor = FromOleColor(wkColor)
+		Txt_InsuranceNo.BackColor = FromOleColor(wkColor)
+		Cbo_Hospitalization.BackColor = FromOleColor(wkColor)
+		Txt_Rate.BackColor = FromOleColor(wkColor)
+		Txt_Total.BackColor = FromOleColor(wkColor)
+		Txt_Payment.BackColor = FromOleColor(wkColor)
+		Txt_Treatment.BackColor = FromOleColor(wkColor)
+		Txt_PublicPay1.BackColor = FromOleColor(wkColor)
+		Txt_PublicPay2.BackColor = FromOleColor(wkColor)
 		
 		lofncEnableChange = True
 		

@@ -199,16 +199,16 @@ No_Data:
         txt_Diagonosis_M.ReadOnly = wkFlg
 
 
-        txt_city.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Recipient.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        CBO_DIAGONOSIS.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Diagonosis_Y.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Diagonosis_M.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
+        txt_city.BackColor = FromOleColor(wkColor)
+        Txt_Recipient.BackColor = FromOleColor(wkColor)
+        CBO_DIAGONOSIS.BackColor = FromOleColor(wkColor)
+        Txt_Diagonosis_Y.BackColor = FromOleColor(wkColor)
+        Txt_Diagonosis_M.BackColor = FromOleColor(wkColor)
 
-        txt_city.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Recipient.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Diagonosis_Y.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
-        Txt_Diagonosis_M.BackColor = System.Drawing.ColorTranslator.FromOle(wkColor)
+        txt_city.BackColor = FromOleColor(wkColor)
+        Txt_Recipient.BackColor = FromOleColor(wkColor)
+        Txt_Diagonosis_Y.BackColor = FromOleColor(wkColor)
+        Txt_Diagonosis_M.BackColor = FromOleColor(wkColor)
 
         ' The Enter and Leave handlers of Txt_City read this flag to ignore focus changes while
         ' the keys are locked.

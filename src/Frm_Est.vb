@@ -62,17 +62,17 @@ Friend Class Frm_Est
 			Case "1", ""
 				Txt_No_Pref.ReadOnly = False
 				Txt_No_Pref.Enabled = True
-				Txt_No_Pref.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No_Pref.BackColor = FromOleColor(&H80000005)
 				Txt_No_Mark.ReadOnly = False
 				Txt_No_Mark.Enabled = True
-				Txt_No_Mark.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No_Mark.BackColor = FromOleColor(&H80000005)
 				Txt_No.ReadOnly = False
 				Txt_No.Enabled = True
-				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No.BackColor = FromOleColor(&H80000005)
 				Txt_No_Eda.Text = ""
 				Txt_No_Eda.ReadOnly = True
 				Txt_No_Eda.Enabled = False
-				Txt_No_Eda.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+				Txt_No_Eda.BackColor = FromOleColor(&H8000000F)
 				
 				' Switching to type 1 always replaces the prefecture with "46".
 				Txt_No_Pref.Text = "46"
@@ -83,17 +83,17 @@ Friend Class Frm_Est
 				Txt_No_Pref.Text = ""
 				Txt_No_Pref.ReadOnly = True
 				Txt_No_Pref.Enabled = False
-				Txt_No_Pref.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+				Txt_No_Pref.BackColor = FromOleColor(&H8000000F)
 				Txt_No_Mark.Text = ""
 				Txt_No_Mark.ReadOnly = True
 				Txt_No_Mark.Enabled = False
-				Txt_No_Mark.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+				Txt_No_Mark.BackColor = FromOleColor(&H8000000F)
 				Txt_No.ReadOnly = False
 				Txt_No.Enabled = True
-				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No.BackColor = FromOleColor(&H80000005)
 				Txt_No_Eda.ReadOnly = False
 				Txt_No_Eda.Enabled = True
-				Txt_No_Eda.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No_Eda.BackColor = FromOleColor(&H80000005)
 				
 				
 		End Select
@@ -888,7 +888,7 @@ Cmd_End_Click_err:
 		'診療科名
 		Lbl_TreatmentName.Text = ""
 		
-		Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+		Txt_Name.BackColor = FromOleColor(&H80000005)
 		
 		Cmd_Reg.Enabled = True
 		
@@ -953,17 +953,17 @@ Cmd_End_Click_err:
 				' With no saved row, the fields use the type 1 layout and the default prefecture.
 				Txt_No_Pref.ReadOnly = False
 				Txt_No_Pref.Enabled = True
-				Txt_No_Pref.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No_Pref.BackColor = FromOleColor(&H80000005)
 				Txt_No_Mark.ReadOnly = False
 				Txt_No_Mark.Enabled = True
-				Txt_No_Mark.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No_Mark.BackColor = FromOleColor(&H80000005)
 				Txt_No.ReadOnly = False
 				Txt_No.Enabled = True
-				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+				Txt_No.BackColor = FromOleColor(&H80000005)
 				Txt_No_Eda.Text = ""
 				Txt_No_Eda.ReadOnly = True
 				Txt_No_Eda.Enabled = False
-				Txt_No_Eda.BackColor = System.Drawing.ColorTranslator.FromOle(&H8000000F)
+				Txt_No_Eda.BackColor = FromOleColor(&H8000000F)
 				Txt_No_Pref.Text = "46"
 			End If
 		End With

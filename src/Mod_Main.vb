@@ -344,11 +344,25 @@ losubNextfocus_Err:
 
     End Function
 
+    ''' <summary>
+    ''' ColorTranslator.FromOle, except that the two system colours the forms use (&H80000005 window,
+    ''' &H8000000F button face) become those colours: Mono reads them as plain RGB, nearly black.
+    ''' </summary>
+    Public Function FromOleColor(ByVal oleColor As Integer) As System.Drawing.Color
+        Select Case oleColor
+            Case &H80000005
+                Return System.Drawing.SystemColors.Window
+            Case &H8000000F
+                Return System.Drawing.SystemColors.Control
+        End Select
+        Return System.Drawing.ColorTranslator.FromOle(oleColor)
+    End Function
+
     Public Sub losubEntRepaint(ByRef obForm As Form, ByRef ctlTarget As Control)
 
         ' &H80000005 is the OLE value for the system Window colour, so the control follows the
         ' user's colour scheme.
-        ctlTarget.BackColor = System.Drawing.ColorTranslator.FromOle(&H80000005)
+        ctlTarget.BackColor = FromOleColor(&H80000005)
 
     End Sub
 
