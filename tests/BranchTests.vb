@@ -12,10 +12,7 @@ Public Class BranchTests
         Dim entry As Frm_Entry = Nothing
         Dim fields = Function() String.Join(",", entry.Txt_Eda.Text, entry.Lbl_EditMode.Text, entry.Cmd_Del.Enabled, entry.Txt_Name.Text, entry.Cbo_Hospitalization.Text, entry.Txt_Total.Text, entry.Txt_Payment.Text, entry.Txt_Treatment.Text)
         Dim robot As New Robot(
-            New Action(Of Form)(Sub(menu)
-                                    CType(menu, Frm_Menu).Cmd_Entry.PerformClick()
-                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
-                                End Sub),
+            Db.Menu(Function(menu) menu.Cmd_Entry),
             New Action(Of Form)(Sub(form)
                                     entry = CType(form, Frm_Entry)
                                     EntryTests.Keys(entry, "12346", "24", "05")

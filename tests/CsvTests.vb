@@ -12,10 +12,7 @@ Public Class CsvTests
         Db.Fresh(Db.Settings & ReportTests.Claims & "UPDATE T_設定 SET path = '" & folder & "';")
         Dim shown As String = Nothing
         Dim robot As New Robot(
-            New Action(Of Form)(Sub(menu)
-                                    CType(menu, Frm_Menu).Cmd_Csv.PerformClick()
-                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
-                                End Sub),
+            Db.Menu(Function(menu) menu.Cmd_Csv),
             New Action(Of Form)(Sub(form)
                                     With CType(form, Frm_Csv)
                                         shown = .Txt_Path.Text

@@ -19,6 +19,14 @@ Public Module Db
     ''' <summary>Settings of type 1 with the billing month 平成24年6月 stored.</summary>
     Public Const Settings As String = "UPDATE T_設定 SET type = 1, kencd = '46', tencd = '1', no = '1234560', name = 'テスト医院', insurance = 1, hospitalization = 2, treatment = 10, request = '2012-06-01 00:00:00';"
 
+    ''' <summary>The menu's part in a test: the job's button, then 終了.</summary>
+    Friend Function Menu(ByVal job As Func(Of Frm_Menu, Button)) As Action(Of Form)
+        Return Sub(form)
+                   job(CType(form, Frm_Menu)).PerformClick()
+                   CType(form, Frm_Menu).Cmd_End.PerformClick()
+               End Sub
+    End Function
+
     Public Sub Exec(ByVal sql As String, Optional ByVal file As String = "Medic_ins.mdb")
         Using connection As New SqliteConnection("Data Source=" & PathOf(file))
             connection.Open()

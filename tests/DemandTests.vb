@@ -13,10 +13,7 @@ Public Class DemandTests
         lofncConnectDB()
         Dim shown As String = Nothing, red As Boolean, afterNo As List(Of String) = Nothing
         Dim robot As New Robot(MsgBoxResult.Ok,
-            New Action(Of Form)(Sub(menu)
-                                    CType(menu, Frm_Menu).Cmd_Demand.PerformClick()
-                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
-                                End Sub),
+            Db.Menu(Function(menu) menu.Cmd_Demand),
             New Action(Of Form)(Sub(form)
                                     With Demand(form)
                                         shown = .Cbo_Demand.Text & .Txt_Year.Text & .Txt_Month.Text
@@ -48,10 +45,7 @@ Public Class DemandTests
         ' The stored month shows again as era, year and month, and the menu no longer warns.
         lofncConnectDB()
         Dim robot2 As New Robot(
-            New Action(Of Form)(Sub(menu)
-                                    CType(menu, Frm_Menu).Cmd_Demand.PerformClick()
-                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
-                                End Sub),
+            Db.Menu(Function(menu) menu.Cmd_Demand),
             New Action(Of Form)(Sub(form)
                                     shown = Demand(form).Cbo_Demand.Text & Demand(form).Txt_Year.Text & Demand(form).Txt_Month.Text
                                     form.Close()

@@ -18,10 +18,7 @@ Public Class EntryTests
         Db.Fresh(Db.Settings)
         Dim log As New List(Of String)
         Dim robot As New Robot(
-            New Action(Of Form)(Sub(menu)
-                                    CType(menu, Frm_Menu).Cmd_Entry.PerformClick()
-                                    CType(menu, Frm_Menu).Cmd_End.PerformClick()
-                                End Sub),
+            Db.Menu(Function(menu) menu.Cmd_Entry),
             New Action(Of Form)(Sub(form)
                                     Dim entry As Frm_Entry = CType(form, Frm_Entry)
                                     With entry
