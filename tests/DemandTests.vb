@@ -9,8 +9,7 @@ Public Class DemandTests
     <Fact>
     Public Sub BillingMonthIsCheckedStoredAndOldClaimsDeleted()
         Db.Fresh(Db.Settings.Replace("request = '2012-06-01 00:00:00'", "request = NULL") &
-                 "INSERT INTO T_データ (code, recipient, diagnosis, eda, request) VALUES ('6', '000000001', '2012-04-01 00:00:00', 1, '2012-05-01 00:00:00'), ('6', '000000002', '2012-05-01 00:00:00', 1, '2012-06-01 00:00:00');", connect:=False)
-        lofncConnectDB()
+                 "INSERT INTO T_データ (code, recipient, diagnosis, eda, request) VALUES ('6', '000000001', '2012-04-01 00:00:00', 1, '2012-05-01 00:00:00'), ('6', '000000002', '2012-05-01 00:00:00', 1, '2012-06-01 00:00:00');")
         Dim shown As String = Nothing, red As Boolean, afterNo As List(Of String) = Nothing
         Dim robot As New Robot(MsgBoxResult.Ok,
             Db.Menu(Function(menu) menu.Cmd_Demand),

@@ -23,8 +23,6 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
                     value = CDate(Expression)
                 ElseIf IsDate(text) Then
                     value = CDate(text)
-                ElseIf IsNumeric(text) Then
-                    value = Date.FromOADate(CDbl(text))
                 Else
                     Return text
                 End If
