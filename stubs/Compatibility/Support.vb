@@ -10,13 +10,13 @@ Namespace Global.Microsoft.VisualBasic.Compatibility.VB6
         Private ReadOnly EraNames() As String = {"", "明治", "大正", "昭和", "平成", "令和"}
         Private Const EraLetters As String = " MTSHR"
 
-        ''' <summary>VB6 Format: dates (with the Japanese era codes), numbers and "@" text.</summary>
+        ''' <summary>VB6 Format: dates (with the Japanese era codes), numbers and "@" text (an empty text too).</summary>
         Public Function Format(ByVal Expression As Object, Optional ByVal Style As String = "") As String
             If Expression Is Nothing OrElse IsDBNull(Expression) Then Return ""
             Dim text As String = CStr(Expression)
+            If Style IsNot Nothing AndAlso Style.Contains("@") Then Return FormatText(text, Style)
             If text = "" Then Return ""
             If Style Is Nothing OrElse Style = "" Then Return text
-            If Style.Contains("@") Then Return FormatText(text, Style)
             If Style.IndexOfAny("yYmMdDhHnNsSgGeE".ToCharArray()) >= 0 Then
                 Dim value As Date
                 If TypeOf Expression Is Date Then
