@@ -930,8 +930,10 @@ Cmd_End_Click_err:
 					Txt_Treatment.Text = .Fields("treatment").Value
 				End If
 				
-				' This fills the department label the same way leaving the field does. TextChanged
-				' is suppressed during load.
+				' TextChanged, which narrows the list to the code, is suppressed during load: the stored
+				' code's item is selected, which fills the department label as a click does, then leaving
+				' the field is run.
+				Lst_Treatment.SelectedIndex = Lst_Treatment.FindString(Txt_Treatment.Text & ":")
 				Call Txt_Treatment_Leave(Txt_Treatment, New System.EventArgs())
 				
 				' A NULL insurance or in/out class selects the item whose code is "0", if there is

@@ -34,9 +34,11 @@ Friend Class Frm_Menu
     ' DateTime  : 04/09/02 09:09
     '---------------------------------------------------------------------------------------
     Private Sub Cmd_Csv_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmd_Csv.Click
-        ' The menu is hidden while the modal screen is open and shown again after it closes.
+        ' The menu is hidden while the modal screen is open and shown again after it closes. The screen
+        ' is disposed, with the message boxes it owned, so that none is left to the finalizer at exit.
         Me.Hide()
         Frm_Csv.ShowDialog()
+        Frm_Csv.Dispose()
         Me.Show()
     End Sub
 
@@ -47,6 +49,7 @@ Friend Class Frm_Menu
     Private Sub Cmd_Demand_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmd_Demand.Click
         Me.Hide()
         Frm_Demand.ShowDialog()
+        Frm_Demand.Dispose()
         Me.Show()
     End Sub
 
@@ -138,6 +141,7 @@ Friend Class Frm_Menu
 
             Me.Hide()
             Frm_Entry.ShowDialog()
+            Frm_Entry.Dispose()
             Me.Show()
         End If
     End Sub
@@ -149,6 +153,7 @@ Friend Class Frm_Menu
     Private Sub Cmd_Est_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmd_Est.Click
         Me.Hide()
         Frm_Est.ShowDialog()
+        Frm_Est.Dispose()
         Me.Show()
     End Sub
 

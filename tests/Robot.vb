@@ -32,10 +32,6 @@ Public Class Robot
                     Catch ex As Exception
                         failure = ex
                     End Try
-                    ' Windows left open (dialogs only hidden) are disposed here, not by the finalizer.
-                    For Each form As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                        form.Dispose()
-                    Next
                 End Using
                 RemoveHandler Application.ThreadException, onError
             End Sub)
@@ -59,8 +55,6 @@ Public Class Robot
         If stopped Then Return
         ' Only the windows of this robot's own thread.
         For Each form As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso Not f.InvokeRequired).ToArray()
-            ' Mono's finalizer of a form fails once its font is gone, and that ends the test run.
-            GC.SuppressFinalize(form)
             If seen.Contains(form) Then Continue For
             Dim isMessage As Boolean = form.GetType().Name = "MessageBoxForm"
             ' A window is taken only by a step of its kind, so a form still loading waits for its messages.
