@@ -237,9 +237,9 @@ Friend Class Frm_Csv
                 loString = ""
 
                 loString = loString & "2," & Microsoft.VisualBasic.Left(loFileNM, 10) & "," & loRecordSet.Fields("診療科コード").Value & ","
-                ' This field is the literal "4" followed by the era year and month of the previous
-                ' month, not loHGCD's looked-up code.
-                loString = loString & "4" & VB6.Format(loseikyu1, "EEMM") & "," & loRecordSet.Fields("市町村番号").Value
+                ' This field is the header's loHGCD: the looked-up era code with the era year and
+                ' month of the previous month.
+                loString = loString & loHGCD & "," & loRecordSet.Fields("市町村番号").Value
                 ' The recipient number is zero-padded to nine digits; 1234 becomes "000001234".
                 loString = loString & ",2," & VB6.Format(loRecordSet.Fields("受給NO").Value, "000000000") & ","""
 
@@ -251,7 +251,9 @@ Friend Class Frm_Csv
                 ' columns are read by position.
                 loString = loString & loRecordSet.Fields("入外").Value & "," & loRecordSet.Fields("割合").Value & ",," & loRecordSet.Fields("合計点数").Value
 
-                loString = loString & "," & loRecordSet.Fields("自己負担額").Value & "," & "4" & VB6.Format(loRecordSet.Fields("実診療年月").Value, "EEMM") & ","
+                ' The treatment month takes the header's era code when it is in the same era as the
+                ' previous month; an earlier era can only be 平成, code 4.
+                loString = loString & "," & loRecordSet.Fields("自己負担額").Value & "," & IIf(Microsoft.VisualBasic.Left(VB6.Format(loRecordSet.Fields("実診療年月").Value, "GGGEEMM"), 2) = logJisyou, CStr(CInt(loCode)), "4") & VB6.Format(loRecordSet.Fields("実診療年月").Value, "EEMM") & ","
 
                 loString = loString & loRecordSet.Fields("公費1").Value & "," & loRecordSet.Fields("公費2").Value
 
@@ -298,7 +300,7 @@ Friend Class Frm_Csv
                 loString = ""
 
                 ' Type 2 leaves the department code column empty.
-                loString = loString & "4," & Microsoft.VisualBasic.Left(loFileNM, 9) & ",,4" & VB6.Format(loseikyu1, "EEMM") & ","
+                loString = loString & "4," & Microsoft.VisualBasic.Left(loFileNM, 9) & ",," & loHGCD & ","
                 loString = loString & loRecordSet.Fields("市町村番号").Value & ",2," & VB6.Format(loRecordSet.Fields("受給NO").Value, "000000000")
 
                 loString = loString & "," & """" & loRecordSet.Fields("氏名").Value & Chr(34) & "," & loBirGengouCode1 & VB6.Format(loRecordSet.Fields("生年月日").Value, "EEMMDD")
@@ -307,7 +309,7 @@ Friend Class Frm_Csv
 
                 loString = loString & loRecordSet.Fields("入外").Value & "," & loRecordSet.Fields("割合").Value & ",," & loRecordSet.Fields("合計点数").Value
 
-                loString = loString & "," & loRecordSet.Fields("自己負担額").Value & "," & "4" & VB6.Format(loRecordSet.Fields("実診療年月").Value, "EEMM") & ","
+                loString = loString & "," & loRecordSet.Fields("自己負担額").Value & "," & IIf(Microsoft.VisualBasic.Left(VB6.Format(loRecordSet.Fields("実診療年月").Value, "GGGEEMM"), 2) = logJisyou, CStr(CInt(loCode)), "4") & VB6.Format(loRecordSet.Fields("実診療年月").Value, "EEMM") & ","
 
                 loString = loString & loRecordSet.Fields("公費1").Value & "," & loRecordSet.Fields("公費2").Value
 
@@ -338,6 +340,9 @@ Exit_Reg_Click:
         Exit Sub
 
 Err_Reg_Click:
+        ' The file and the open recordset are let go, so a later run can write the file again.
+        If loFileSt <> 0 Then FileClose(loFileSt)
+        If Not loRecordSet Is Nothing Then loRecordSet.Close()
         Select Case Err.Number
             ' Error 61 is the runtime's disk-full error.
             Case 61

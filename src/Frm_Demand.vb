@@ -155,6 +155,7 @@ Friend Class Frm_Demand
 
 ' Undoes the transaction and shows the error number and description.
 L_ERR:
+        If Not rs1 Is Nothing Then rs1.Close()
         wkSess.Rollback()
         'カーソルを元に戻す
         Cursor.Current = Cursors.Default
@@ -619,6 +620,7 @@ L_ERR:
                 wkno = VB6.Format(.Fields("request").Value, "GGGEE年MM月DD日")
                 nengo = Strings.Left(wkno, 2)
                 stsql = "SELECT * FROM T_元号 " & "WHERE name='" & nengo & "'" & vbCr
+                rs.Close()
                 rs = gbSess.OpenRecordset(stsql, DAO.RecordsetTypeEnum.dbOpenSnapshot)
                 With rs
 

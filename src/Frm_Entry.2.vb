@@ -285,9 +285,7 @@ PROC_ERR:
 		With recSess
 			If .EOF Then
 				.AddNew()
-				' When the city name did not resolve, the new row's code is stored as an empty
-				' string.
-				.Fields("code").Value = IIf(Lbl_CityName.Text = "", "", wkCity)
+				.Fields("code").Value = wkCity
 				.Fields("recipient").Value = wkRecipient
 				.Fields("diagnosis").Value = wkDiagnosis
 				.Fields("eda").Value = wkEda
@@ -344,6 +342,8 @@ PROC_ERR:
 		Exit Sub
 		
 PROC_ERR: 
+		If Not recBase Is Nothing Then recBase.Close()
+		If Not recSess Is Nothing Then recSess.Close()
 		wkSess.Rollback()
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 		MsgBox("予期せぬエラーです。" & vbCrLf & "エラーコード：" & Str(Err.Number) & vbCrLf & Err.Description, MsgBoxStyle.Exclamation, "エラー")

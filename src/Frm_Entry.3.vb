@@ -248,10 +248,9 @@ Partial Friend Class Frm_Entry
             loDay = True
             GoTo EventExitSub
         End If
+        ' Compared against the claim month itself, as in the year field's check, so a treatment
+        ' month equal to the claim month passes.
         RequestDate = VB6.Format(Txt_Request.Text, "yyyy/mm")
-        ' Compared against the month before the claim month. For a claim month of 2015/06,
-        ' RequestDate becomes 2015/05, so a treatment month of 2015/06 counts as future here.
-        RequestDate = VB6.Format(DateAdd(DateInterval.Month, -1, CDate(RequestDate)), "yyyy/mm")
 
         ' Both sides are zero-padded "yyyy/mm" strings, so string order matches date order, for
         ' example "2015/04" < "2015/05".
@@ -395,8 +394,8 @@ EventExitSub:
             GoTo EventExitSub
         End If
 
-        ' Unlike the month field's check, this compares against the claim month itself, so a
-        ' treatment month equal to the claim month passes here.
+        ' This compares against the claim month itself, so a treatment month equal to the claim
+        ' month passes here.
         RequestDate = VB6.Format(Txt_Request.Text, "yyyy/mm")
 
         If VB6.Format(StrCheck, "yyyy/mm") > RequestDate Then

@@ -252,7 +252,7 @@ Partial Friend Class Frm_Entry
                 KeyAscii = 0
             End If
 
-            lnCnt = InStr(Txt_Payment.Text, ",")
+            lnCnt = InStr(Txt_Total.Text, ",")
             If VB.Len(Txt_Total.Text) = 10 And lnCnt = 0 Then
                 KeyAscii = 0
             End If

@@ -130,6 +130,8 @@ Partial Friend Class Frm_Entry
 			
 			Cmd_Del.Enabled = True
 			Cmd_Link.Enabled = True
+		Else
+			lobjDataRS.Close()
 		End If
 		
 		'万が一ない場合は、１をセット
@@ -151,8 +153,9 @@ Partial Friend Class Frm_Entry
 		With lobjBaseRS
 			If Not .EOF Then
 				Txt_Name.Text = IIf(IsDBNull(.Fields("name").Value), "", .Fields("name").Value)
-				lstrTmp = Trim(CStr(.Fields("birthday").Value))
-				If Not IsDBNull(lstrTmp) Or lstrTmp <> "" Then
+				' A blank birthday gives "" and leaves the date fields empty.
+				lstrTmp = Trim(.Fields("birthday").Value & "")
+				If lstrTmp <> "" Then
 					' "ggg" yields the era name. The combo must list 平成, 昭和 and 大正 at indexes 0 to
 					' 2, and any other era leaves it unselected.
 					lstrData = VB6.Format(lstrTmp, "ggg")
@@ -175,11 +178,11 @@ Partial Friend Class Frm_Entry
 					Txt_BD_D.Text = ""
 				End If
 				
-				lstrInsuranceNo = Trim(CStr(.Fields("n_insurance").Value))
+				lstrInsuranceNo = Val(.Fields("n_insurance").Value & "")
 				
 				For lintIdx = 0 To Cbo_Insurance.Items.Count - 1
-					' With Option Strict Off, the item data is compared with the trimmed field
-					' text after conversion. The first match wins, and with no match the current
+					' With Option Strict Off, the item data is compared with the field's number, 0
+					' when it is blank. The first match wins, and with no match the current
 					' selection stays.
 					If CInt(VB6.GetItemData(Cbo_Insurance, lintIdx)) = lstrInsuranceNo Then
 						Cbo_Insurance.SelectedIndex = lintIdx
@@ -247,6 +250,7 @@ Partial Friend Class Frm_Entry
 				
 			End If
 		End With
+		lobjBaseRS.Close()
 		
 		'---- 2000.11.12 ---- start
 		Txt_Total.Text = ""

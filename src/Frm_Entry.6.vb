@@ -156,7 +156,8 @@ Partial Friend Class Frm_Entry
                 Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
                 Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
                 iErrFlg = 1
-            Else
+            ElseIf VB6.Format(szDateWork, "yyyy/mm") <= VB6.Format(Txt_Request.Text, "yyyy/mm") Then
+                ' A birth month after the claim month keeps its red from the check above.
                 Call losubEntRepaint(Me, Txt_BD_Y)
                 Call losubEntRepaint(Me, Txt_BD_M)
                 Call losubEntRepaint(Me, Txt_BD_D)
@@ -240,7 +241,7 @@ Partial Friend Class Frm_Entry
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay1, "ERR02", "公費1", "")
             Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
             iErrFlg = 1
-        Else
+        ElseIf Len(Txt_PublicPay1.Text) < 3 Then
             Call losubEntRepaint(Me, Txt_PublicPay1)
         End If
 
@@ -262,7 +263,7 @@ Partial Friend Class Frm_Entry
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay2, "ERR02", "公費2", "")
             Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
             iErrFlg = 1
-        Else
+        ElseIf Len(Txt_PublicPay2.Text) < 3 Then
             Call losubEntRepaint(Me, Txt_PublicPay2)
         End If
 
@@ -273,7 +274,8 @@ Partial Friend Class Frm_Entry
             Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
             Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
             iErrFlg = 1
-        Else
+        ElseIf Len(Txt_PublicPay2.Text) < 3 And (Txt_PublicPay2.Text = "" Or IsNumeric(Txt_PublicPay2.Text)) Then
+            ' Code 2 keeps the red from its own checks above.
             Call losubEntRepaint(Me, Txt_PublicPay2)
         End If
 
@@ -340,6 +342,7 @@ Partial Friend Class Frm_Entry
                 iRet = MsgBox(iRet, MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "入力チェック")
                 If iRet = CStr(7) Then
                     Me.Txt_Total.Focus()
+                    rec.Close()
                     GoTo L0
                 End If
             End If
@@ -358,11 +361,13 @@ Partial Friend Class Frm_Entry
                 iRet = MsgBox(iRet, MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical, "入力チェック")
                 If iRet = CStr(7) Then
                     Me.Txt_Total.Focus()
+                    rec.Close()
                     GoTo L0
                 End If
             End If
         End If
 
+        rec.Close()
         rec = gbSess.OpenRecordset("SELECT tencd FROM T_設定 ", DAO.RecordsetTypeEnum.dbOpenSnapshot)
         ' When tencd is "4" the duplicate-claim check is skipped.
         If rec.Fields("tencd").Value <> "4" Then

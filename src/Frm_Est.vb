@@ -162,9 +162,6 @@ Friend Class Frm_Est
 			
 			If wkRtn = MsgBoxResult.Yes Then
 				gbSess.Execute("DELETE FROM T_データ")
-				' The saved number is updated right after the delete, so a second registration
-				' with the same number in this session does not ask again.
-				loSvKikanNo = Txt_No_Pref.Text & Txt_No_Mark.Text & Txt_No.Text & Txt_No_Eda.Text
 			Else
 				wkSess.Rollback()
 				Exit Sub
@@ -268,6 +265,9 @@ Friend Class Frm_Est
 		obT_Setting = Nothing
 		
 		wkSess.CommitTrans()
+		' The saved number is updated once the delete is committed, so a second registration
+		' with the same number in this session does not ask again, and a rolled-back one does.
+		loSvKikanNo = Txt_No_Pref.Text & Txt_No_Mark.Text & Txt_No.Text & Txt_No_Eda.Text
 		
 		' 処理完了画面
 		wkSvMsg = ""
@@ -515,7 +515,8 @@ Cmd_End_Click_err:
 		' the typed text.
 		If Txt_Treatment.Text <> "" Then
 			If loClick = False Then
-				Lbl_TreatmentName.Text = Mid(VB6.GetItemString(Lst_Treatment, 0), InStr(VB6.GetItemString(Lst_Treatment, 0), ":") + 1)
+				' A code that matches no department leaves the list empty and the name blank.
+				If Lst_Treatment.Items.Count > 0 Then Lbl_TreatmentName.Text = Mid(VB6.GetItemString(Lst_Treatment, 0), InStr(VB6.GetItemString(Lst_Treatment, 0), ":") + 1)
 			Else
 				loClick = False
 			End If
@@ -808,7 +809,7 @@ Cmd_End_Click_err:
 					wkMsg = ""
 					wkMsg = wkMsg & "機関番号が間違っています。" & vbCr
 					wkMsg = wkMsg & "登録してもよろしいですか？" & vbCr
-					wkConfirmFlg = MsgBox(wkMsg, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question, "入力チェック")
+					wkConfirmFlg = MsgBox(wkMsg, MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "入力チェック")
 					' MsgBox returns 7 for No, compared here as text.
 					If wkConfirmFlg = CStr(7) Then 'NO
 						Txt_No.Focus()
@@ -899,7 +900,7 @@ Cmd_End_Click_err:
 			If .EOF = False Then
 				' A NULL type selects code "0". A blank code leaves the selection unchanged, as
 				' lofncSelectComboList exits early.
-				If IsDBNull(Trim(obT_Setting.Fields("type").Value)) Then
+				If IsDBNull(obT_Setting.Fields("type").Value) Then
 					wkType = 0
 					Call lofncSelectComboList(Cbo_Type, wkType)
 				Else
@@ -909,13 +910,13 @@ Cmd_End_Click_err:
 				' The combo is selected before the number fields are filled. Selecting it fires
 				' Cbo_Type_SelectedIndexChanged, which for type 1 sets the prefecture to "46". The
 				' stored kencd written next must overwrite that.
-				If .Fields("type").Value = 2 Then
+				If Val(.Fields("type").Value & "") = 2 Then
 					Txt_No_Pref.Text = ""
 					Txt_No_Mark.Text = ""
 					Txt_No.Text = IIf(IsDBNull(.Fields("no").Value) = True, "", .Fields("no").Value)
 					Txt_No_Eda.Text = IIf(IsDBNull(.Fields("eda").Value) = True, "", .Fields("eda").Value)
 					Txt_Name.Text = IIf(IsDBNull(.Fields("name").Value) = True, "", .Fields("name").Value)
-				ElseIf .Fields("type").Value = 1 Then 
+				ElseIf Val(.Fields("type").Value & "") = 1 Then 
 					Txt_No_Pref.Text = IIf(IsDBNull(.Fields("kencd").Value) = True, "", .Fields("kencd").Value)
 					Txt_No_Mark.Text = IIf(IsDBNull(.Fields("tencd").Value) = True, "", .Fields("tencd").Value)
 					Txt_No.Text = IIf(IsDBNull(.Fields("no").Value) = True, "", .Fields("no").Value)

@@ -107,7 +107,7 @@ Friend Class Frm_Menu
                     Ret = True
                 Else
                     If Trim(.Fields("type").Value = 1) Then
-                        If IsDBNull(.Fields("kencd").Value) Or .Fields("kencd").Value.ToString.Trim = "" Or IsDBNull(Trim(.Fields("tencd").Value)) Or Trim(CStr(.Fields("tencd").Value)) = "" Then
+                        If IsDBNull(.Fields("kencd").Value) Or .Fields("kencd").Value.ToString.Trim = "" Or IsDBNull(.Fields("tencd").Value) Or .Fields("tencd").Value.ToString.Trim = "" Then
                             Msg = ""
                             Msg = Msg & "設定機能にて、項目を設定してください。" & vbCr
                             MsgBox(Msg, MsgBoxStyle.Exclamation, "処理確認")
@@ -162,7 +162,12 @@ Friend Class Frm_Menu
     ' DateTime  : 04/09/02 09:10
     '---------------------------------------------------------------------------------------
     Private Sub Cmd_fdChk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Cmd_fdChk.Click
-        losubFdChk()
+        ' The CSV (5) and the log (4) are closed even when the check stops on an error.
+        Try
+            losubFdChk()
+        Finally
+            FileClose(4, 5)
+        End Try
     End Sub
 
     '---------------------------------------------------------------------------------------
@@ -246,6 +251,7 @@ Friend Class Frm_Menu
         If rcd.EOF Then
             MsgBox("該当データがありません。", MsgBoxStyle.Information, "該当件数チェック")
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            rcd.Close()
             Exit Sub
         End If
 
@@ -298,7 +304,7 @@ Friend Class Frm_Menu
                     MsgBox(Msg, MsgBoxStyle.Exclamation, "処理確認")
                 Else
                     If Trim(.Fields("type").Value = 1) Then
-                        If IsDBNull(.Fields("kencd").Value) Or .Fields("kencd").Value.ToString.Trim = "" Or IsDBNull(Trim(.Fields("tencd").Value)) Or Trim(CStr(.Fields("tencd").Value)) = "" Then
+                        If IsDBNull(.Fields("kencd").Value) Or .Fields("kencd").Value.ToString.Trim = "" Or IsDBNull(.Fields("tencd").Value) Or .Fields("tencd").Value.ToString.Trim = "" Then
                             Msg = ""
                             Msg = Msg & "設定機能にて、項目を設定してください。" & vbCr
                             MsgBox(Msg, MsgBoxStyle.Exclamation, "処理確認")
@@ -402,17 +408,18 @@ Friend Class Frm_Menu
 
             '------Ｖｅｒ1.11：H16.02.01---------------------------------------
             .MoveFirst()
-            ' Renames the first row with code 6 and stops the scan. The rename and the Ver write
-            ' repeat on every call while such a row exists.
+            ' Renames the first row with code 6 that is not yet 伊佐市 and stops the scan, so the
+            ' rename and the Ver write run once.
             While Not rcd.EOF
                 'UPGRADE_WARNING: オブジェクト .Fields("code").Value の既定プロパティを解決できませんでした。"
-                If .Fields("code").Value = 6 Then
+                If .Fields("code").Value = 6 And .Fields("name").Value & "" <> "伊佐市" Then
                     .Edit()
                     'UPGRADE_WARNING: オブジェクト .Fields("name").Value の既定プロパティを解決できませんでした。"
                     .Fields("name").Value = "伊佐市"
                     .Update()
 
                     'ＤＢオープン
+                    If gir Is Nothing = False Then gir.Close()
                     gir = gbSess.OpenRecordset("SELECT * FROM T_設定", DAO.RecordsetTypeEnum.dbOpenDynaset)
                     With gir
                         .Edit()
@@ -438,6 +445,7 @@ Friend Class Frm_Menu
                 .Update()
 
                 'ＤＢオープン
+                If gir Is Nothing = False Then gir.Close()
                 gir = gbSess.OpenRecordset("SELECT * FROM T_設定", DAO.RecordsetTypeEnum.dbOpenDynaset)
                 With gir
                     .Edit()
@@ -599,8 +607,9 @@ Friend Class Frm_Menu
                     End If
 
                     If Fcnt = 5 Then
-                        ' The header row count is taken from header field 5.
-                        loGyoCnt = loString(5)
+                        ' The header row count is taken from header field 5; a blank or non-numeric
+                        ' count gives 0.
+                        loGyoCnt = Val(loString(5))
                     End If
 
                     ' wkS is 1 here, so this keeps only the text after the comma.
@@ -626,7 +635,7 @@ Friend Class Frm_Menu
 
                     ' loKikanno joins header fields 3 and 6 with a comma.
                     loKikanno = loString(3) & "," & loString(6)    '2005/02/01 byte追加
-                    loGyoCnt = loString(5)          'ヘッダー行数
+                    loGyoCnt = Val(loString(5))          'ヘッダー行数
                 End If
                 wkHFlg = False
             Else
@@ -840,15 +849,17 @@ Friend Class Frm_Menu
                 ' IsDate then rejects a month such as 13.
                 strTmpYmd = "" & Gengo & Mid(loString(2), 2, 2) & "年" & VB6.Format(Mid(loString(2), 4, 2), "00") & "月"
 
-                ' The tests below compare text, not dates. They order months correctly only when
-                ' both sides carry the same era name and a zero-padded two-digit year and month.
+                ' The tests below compare text, not dates, except the fixed 平成24年4月 threshold, which
+                ' is compared as a date since an era name such as 令和 sorts below 平成 as text. Text
+                ' orders months correctly only when both sides carry the same era name and a
+                ' zero-padded two-digit year and month.
                 If Not IsDate(strTmpYmd) Then
                     loRErrFlg = True
                     Call losubErrlog(2, "診療年月の年月不正", -1)
                 ElseIf strTmpYmd > Ymd Then
                     loRErrFlg = True
                     Call losubErrlog(2, "診療年月が未来年月", -1)
-                ElseIf strTmpYmd < "平成24年04月" Then
+                ElseIf CDate(strTmpYmd) < #4/1/2012# Then
                     loWFlg = True
                     Call losubErrlog(2, "診療年月が２４年３月以前", -1)
                 Else
@@ -880,7 +891,7 @@ Friend Class Frm_Menu
                         End If
                     ElseIf loString(0) = 3 Then
                         'チェックデジットにしない場合
-                        If Not IsNumeric(Strings.Left(loString(3), 7)) And Not IsNumeric(Strings.Right(loString(3), 1)) Then
+                        If Not IsNumeric(Strings.Left(loString(3), 7)) Or Not IsNumeric(Strings.Right(loString(3), 1)) Then
                             loRErrFlg = True
                             Call losubErrlog(2, "施術機関番号が数値ではない", 0)
                             GoTo PrgExit
@@ -936,7 +947,7 @@ Friend Class Frm_Menu
                     End If
                 ElseIf CDbl(loString(0)) = 4 Then
                     'チェックデジットにしない場合
-                    If Not IsNumeric(Strings.Left(loString(2), 7)) And Not IsNumeric(Strings.Right(loString(2), 1)) Then
+                    If Not IsNumeric(Strings.Left(loString(2), 7)) Or Not IsNumeric(Strings.Right(loString(2), 1)) Then
                         loRErrFlg = True
                         Call losubErrlog(2, "施術機関番号が数値ではない", 0)
                         GoTo PrgExit
@@ -992,7 +1003,7 @@ Friend Class Frm_Menu
                             loRErrFlg = True
                             Call losubErrlog(2, "診療年月が未来年月", 0)
                         End If
-                        If strTmpYmd < "平成24年04月" Then
+                        If CDate(strTmpYmd) < #4/1/2012# Then
                             loWFlg = True
                             Call losubErrlog(2, "診療年月が24年3月以前", 0)
                         End If
@@ -1059,6 +1070,7 @@ Friend Class Frm_Menu
                                             strgengoYmdB = .Fields("name").Value
                                         End If
                                     End With
+                                    rcd.Close()
 
                                     '生年月日(未来)チェック用
                                     strTmpYmd = "" & strgengoYmdB & Mid(loString(9), 2, 2) & "年" & VB6.Format(Mid(loString(9), 4, 2), "00") & "月"
@@ -1162,8 +1174,9 @@ Friend Class Frm_Menu
                                 Else
                                     '自己負担額の算出
                                     If CDbl(loString(0)) = 4 Then
-                                        wkwarekan = (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1) - (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1)
-                                        wkwarekan2 = (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1) + (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1)
+                                        ' Type 4 totals are in yen: total × ratio / 10 ± 10%.
+                                        wkwarekan = (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1) - (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1 * 0.1)
+                                        wkwarekan2 = (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1) + (Int(CDbl(loString(15))) * Int(CDbl(loString(13))) * 0.1 * 0.1)
                                     Else
                                         ' For type 2 the accepted self-payment range is total ×
                                         ' ratio ± 10%. A total of 1000 and a ratio of 3 give 2700
@@ -1212,6 +1225,7 @@ Friend Class Frm_Menu
                                                     wkGengo = .Fields("name").Value
                                                 End If
                                             End With
+                                            rcd.Close()
                                             '<<<241>>>----------------------------------------------------------------------------
 
                                             '実診療年月
@@ -1221,7 +1235,7 @@ Friend Class Frm_Menu
                                             If strTmpYmd < strYmd Then
                                                 loRErrFlg = True
                                                 Call losubErrlog(2, "実診療年月が未来年月", 0)
-                                            ElseIf strTmpYmd < "平成24年04月" Then
+                                            ElseIf CDate(strTmpYmd) < #4/1/2012# Then
                                                 loRErrFlg = True
                                                 Call losubErrlog(2, "実診療年月が２４年３月以前", 0)
                                             Else
@@ -1298,9 +1312,8 @@ PrgExit:
         ElseIf wkErrKind = 2 Then 'CSVファイルの内容エラー
             ' Header lines (type 1 or 3) and detail lines use different column layouts.
             If loString(0) = "1" Or loString(0) = "3" Then  '請求リスト(基本)
-                ' Header field 5 goes through CDbl and Int, so it must be numeric by the time a
-                ' header message is logged.
-                wkInfo = VB6.Format(loString(0) & " ", "@@@") & "|" & VB6.Format(loString(1) & " ", "@@@@@@@") & "|" & VB6.Format(loString(2) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(3) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(4) & " ", "@@@@") & "| " & VB6.Format(Int(CDbl(loString(5))) & " ", "@@@@@@@@@@@@@@@!") & "|" & loString(6)
+                ' Header field 5 goes through Val and Int, so a blank or non-numeric count shows 0.
+                wkInfo = VB6.Format(loString(0) & " ", "@@@") & "|" & VB6.Format(loString(1) & " ", "@@@@@@@") & "|" & VB6.Format(loString(2) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(3) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(4) & " ", "@@@@") & "| " & VB6.Format(Int(Val(loString(5))) & " ", "@@@@@@@@@@@@@@@!") & "|" & loString(6)
 
                 If wkHFlg = 0 And loRErrFlg = True Then
                     wkInfoNG = loRec
@@ -1308,22 +1321,22 @@ PrgExit:
 
             Else    '請求リスト(明細)
                 ' These lines rewrite loString(15) and loString(16) in place. A blank becomes 0
-                ' and any other value becomes its integer part, so lofncStrCheck sees the changed
-                ' values after this call returns.
+                ' and a number becomes its integer part, so lofncStrCheck sees the changed values
+                ' after this call returns. Other text is kept and logged as it is.
                 If loString(15) = "" Then
                     loString(15) = "0"
-                Else
+                ElseIf IsNumeric(loString(15)) Then
                     loString(15) = Int(CDbl(loString(15)))
                 End If
                 If loString(16) = "" Then
                     loString(16) = "0"
-                Else
+                ElseIf IsNumeric(loString(16)) Then
                     loString(16) = Int(CDbl(loString(16)))
                 End If
 
                 ' The name is padded with full-width spaces and cut to 10 characters. The other
                 ' fields are padded to fixed widths with "@".
-                wkInfo = VB6.Format(loString(0) & " ", "@@@") & "|" & VB6.Format(loString(1) & " ", "@@@@@@@") & "|" & VB6.Format(loString(2) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(3) & " ", "@@@@") & "|" & VB6.Format(loString(4) & " ", "@@@@@@@") & "|" & VB6.Format(loString(5) & " ", "@@@@") & "|" & VB6.Format(loString(6) & " ", "@@@") & "|" & VB6.Format(loString(7) & " ", "@@@@@@@@@@@@") & "|" & Strings.Left(loString(8) & "　　　　　　　　　　　　　　　", 10) & "|" & VB6.Format(loString(9), "@@@@@@@@@") & "|" & VB6.Format(loString(10) & " ", "@@@") & "|" & VB6.Format(loString(11) & " ", "@@@@@@@@@@") & "|" & VB6.Format(loString(12) & " ", "@@@@") & "|" & VB6.Format(loString(13) & " ", "@@@@") & "|" & VB6.Format(loString(14) & " ", "@@@@") & "|" & VB6.Format(Int(CDbl(loString(15))) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(Int(CDbl(loString(16))) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(17) & " ", "@@@@@@@") & "|" & VB6.Format(loString(18) & " ", "@@@@") & "|" & VB6.Format(loString(19) & " ", "@@@@") & "|" & VB6.Format(loString(20) & " ", "@@@@") & "|" & loString(21) & " "
+                wkInfo = VB6.Format(loString(0) & " ", "@@@") & "|" & VB6.Format(loString(1) & " ", "@@@@@@@") & "|" & VB6.Format(loString(2) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(3) & " ", "@@@@") & "|" & VB6.Format(loString(4) & " ", "@@@@@@@") & "|" & VB6.Format(loString(5) & " ", "@@@@") & "|" & VB6.Format(loString(6) & " ", "@@@") & "|" & VB6.Format(loString(7) & " ", "@@@@@@@@@@@@") & "|" & Strings.Left(loString(8) & "　　　　　　　　　　　　　　　", 10) & "|" & VB6.Format(loString(9), "@@@@@@@@@") & "|" & VB6.Format(loString(10) & " ", "@@@") & "|" & VB6.Format(loString(11) & " ", "@@@@@@@@@@") & "|" & VB6.Format(loString(12) & " ", "@@@@") & "|" & VB6.Format(loString(13) & " ", "@@@@") & "|" & VB6.Format(loString(14) & " ", "@@@@") & "|" & VB6.Format(loString(15) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(16) & " ", "@@@@@@@@@@@@") & "|" & VB6.Format(loString(17) & " ", "@@@@@@@") & "|" & VB6.Format(loString(18) & " ", "@@@@") & "|" & VB6.Format(loString(19) & " ", "@@@@") & "|" & VB6.Format(loString(20) & " ", "@@@@") & "|" & loString(21) & " "
 
                 If wkHFlg = 0 And loRErrFlg = True Then
                     wkInfoNG = loRec

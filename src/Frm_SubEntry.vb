@@ -47,13 +47,15 @@ Friend Class Frm_SubEntry
 		If Not DAO_rs.EOF Then
 			DAO_rs.MoveFirst()
 			' A new sub-entry takes the next branch number after the highest one in WK_データ. For
-			' example, existing branches 1, 2 and 3 give 4.
-			wkEda = DAO_rs.Fields("枝番の最大").Value + 1
+			' example, existing branches 1, 2 and 3 give 4, and an empty table gives 1.
+			wkEda = IIf(IsDBNull(DAO_rs.Fields("枝番の最大").Value), 0, DAO_rs.Fields("枝番の最大").Value) + 1
 			Frm_Entry.Txt_Eda.Text = wkEda
 		Else
 			' With no row, the form stays open and nothing on the main screen is prefilled.
+			DAO_rs.Close()
 			GoTo EventExitSub
 		End If
+		DAO_rs.Close()
 		
 		SQL = ""
 		SQL = SQL & "SELECT * " & vbCr
@@ -68,8 +70,8 @@ Friend Class Frm_SubEntry
 			
 			If Not .EOF Then
 				Frm_Entry.Txt_Name.Text = IIf(IsDBNull(.Fields("name").Value), "", .Fields("name").Value)
-				bday = Trim(.Fields("birthday").Value)
-				If Not IsDBNull(bday) Or bday <> "" Then
+				bday = Trim(.Fields("birthday").Value & "")
+				If bday <> "" Then
 					' The "ggg" format gives the era name. The era maps to combo index 0, 1 or 2,
 					' and any other era clears the selection. "ee" is the year within the era, so
 					' 1990-05-03 gives 平成, 02, 05, 03.
@@ -92,7 +94,8 @@ Friend Class Frm_SubEntry
 					Frm_Entry.Txt_BD_D.Text = ""
 				End If
 				
-				Insurance = Trim(.Fields("n_insurance").Value)
+				' A blank insurance gives 0, which matches no item.
+				Insurance = Val(.Fields("n_insurance").Value & "")
 				For i = 0 To Frm_Entry.Cbo_Insurance.Items.Count - 1
 					' The combo is matched on item data, not on its text. If nothing matches, the
 					' previous selection stays.
@@ -111,6 +114,7 @@ Friend Class Frm_SubEntry
 			End If
 			
 		End With
+		DAO_rs.Close()
 		
 		Frm_Entry.Txt_Total.Text = ""
 		Frm_Entry.Txt_Payment.Text = ""
@@ -159,7 +163,8 @@ Friend Class Frm_SubEntry
 						End If
 					Next 
 				Else
-					Frm_Entry.Cbo_Hospitalization.SelectedIndex = i
+					' An empty default selects the first item, as for insurance.
+					Frm_Entry.Cbo_Hospitalization.SelectedIndex = 0
 				End If
 				
 				Frm_Entry.Txt_Treatment.Text = IIf(IsDBNull(.Fields("treatment").Value), "", .Fields("treatment").Value)
@@ -234,16 +239,18 @@ EventExitSub:
 				DAO_rs.MoveNext()
 				
 				i = i + 1
-				If i > 11 Then
-					MsgBox("枝番が１０を超えています。")
-					Exit Do
-				End If
 				If i = 10 Then
 					' Only ten rows exist, so adding is hidden once they are all filled.
 					Cmd_tuika.Visible = False
 				End If
+				' An eleventh record has no row to show.
+				If i = 10 And Not DAO_rs.EOF Then
+					MsgBox("枝番が１０を超えています。")
+					Exit Do
+				End If
 			Loop 
 		End If
+		DAO_rs.Close()
 	End Sub
 	
 	''' <summary>
@@ -298,8 +305,8 @@ EventExitSub:
 			If .eof = False Then
 				Frm_Entry.Txt_Eda.Text = eda
 				Frm_Entry.Txt_Name.Text = IIf(IsDBNull(.Fields("name").Value), "", .Fields("name").Value)
-				bday = Trim(.Fields("birthday").Value)
-				If Not IsDBNull(bday) Or bday <> "" Then
+				bday = Trim(.Fields("birthday").Value & "")
+				If bday <> "" Then
 					era = VB6.Format(bday, "ggg")
 					If era = "平成" Then
 						Frm_Entry.Cbo_BD.SelectedIndex = 0
@@ -320,6 +327,7 @@ EventExitSub:
 				End If
 			End If
 		End With
+		DAO_rs.Close()
 			
 		SQL = ""
 		SQL = SQL & "SELECT * " & vbCr
@@ -344,45 +352,48 @@ EventExitSub:
 		End If
 		
 		With EDARec
+			' The rest is read only from a matching row.
+			If Not .EOF Then
 			
-			Insurance = Trim(.Fields("insurance").Value)
-			For i = 0 To Frm_Entry.Cbo_Insurance.Items.Count - 1
-				If VB6.GetItemData(Frm_Entry.Cbo_Insurance, i) = Insurance Then
-					Frm_Entry.Cbo_Insurance.SelectedIndex = i
-					Exit For
+				Insurance = Trim(.Fields("insurance").Value)
+				For i = 0 To Frm_Entry.Cbo_Insurance.Items.Count - 1
+					If VB6.GetItemData(Frm_Entry.Cbo_Insurance, i) = Insurance Then
+						Frm_Entry.Cbo_Insurance.SelectedIndex = i
+						Exit For
+					End If
+				Next i
+			
+				Frm_Entry.Txt_InsuranceNo.Text = IIf(IsDBNull(.Fields("insurance_no").Value), "", .Fields("insurance_no").Value)
+			
+				Hospitalization = Trim(.Fields("hospitalization").Value)
+				For i = 0 To Frm_Entry.Cbo_Hospitalization.Items.Count - 1
+					If VB6.GetItemData(Frm_Entry.Cbo_Hospitalization, i) = Hospitalization Then
+						Frm_Entry.Cbo_Hospitalization.SelectedIndex = i
+						Exit For
+					End If
+				Next i
+			
+				Frm_Entry.Txt_Rate.Text = IIf(IsDBNull(.Fields("ratio").Value), "", .Fields("ratio").Value)
+			
+				If Frm_Entry.Txt_Rate.Text <> "" Then
+					Frm_Entry.Lbl_RateName.Text = Mid(VB6.GetItemString(Frm_Entry.Lst_Rate, 0), InStr(VB6.GetItemString(Frm_Entry.Lst_Rate, 0), ":") + 1)
 				End If
-			Next i
 			
-			Frm_Entry.Txt_InsuranceNo.Text = IIf(IsDBNull(.Fields("insurance_no").Value), "", .Fields("insurance_no").Value)
-			
-			Hospitalization = Trim(.Fields("hospitalization").Value)
-			For i = 0 To Frm_Entry.Cbo_Hospitalization.Items.Count - 1
-				If VB6.GetItemData(Frm_Entry.Cbo_Hospitalization, i) = Hospitalization Then
-					Frm_Entry.Cbo_Hospitalization.SelectedIndex = i
-					Exit For
+				If Frm_Entry.Lbl_RateName.Text = "" Then
+					Frm_Entry.Txt_Rate.Text = ""
 				End If
-			Next i
 			
-			Frm_Entry.Txt_Rate.Text = IIf(IsDBNull(.Fields("ratio").Value), "", .Fields("ratio").Value)
+				Frm_Entry.Txt_Treatment.Text = IIf(IsDBNull(.Fields("treatment").Value), "", .Fields("treatment").Value)
+				Frm_Entry.Lst_Treatment.Visible = False
+				If Frm_Entry.Txt_Treatment.Text <> "" And flgTreatment = False Then
+					Frm_Entry.Lbl_TreatmentName.Text = Mid(VB6.GetItemString(Frm_Entry.Lst_Treatment, 0), InStr(VB6.GetItemString(Frm_Entry.Lst_Treatment, 0), ":") + 1)
+				End If
 			
-			If Frm_Entry.Txt_Rate.Text <> "" Then
-				Frm_Entry.Lbl_RateName.Text = Mid(VB6.GetItemString(Frm_Entry.Lst_Rate, 0), InStr(VB6.GetItemString(Frm_Entry.Lst_Rate, 0), ":") + 1)
+				If Frm_Entry.Lbl_TreatmentName.Text = "" Then
+					Frm_Entry.Txt_Treatment.Text = ""
+				End If
+			
 			End If
-			
-			If Frm_Entry.Lbl_RateName.Text = "" Then
-				Frm_Entry.Txt_Rate.Text = ""
-			End If
-			
-			Frm_Entry.Txt_Treatment.Text = IIf(IsDBNull(.Fields("treatment").Value), "", .Fields("treatment").Value)
-			Frm_Entry.Lst_Treatment.Visible = False
-			If Frm_Entry.Txt_Treatment.Text <> "" And flgTreatment = False Then
-				Frm_Entry.Lbl_TreatmentName.Text = Mid(VB6.GetItemString(Frm_Entry.Lst_Treatment, 0), InStr(VB6.GetItemString(Frm_Entry.Lst_Treatment, 0), ":") + 1)
-			End If
-			
-			If Frm_Entry.Lbl_TreatmentName.Text = "" Then
-				Frm_Entry.Txt_Treatment.Text = ""
-			End If
-			
 		End With
 		
 		EDARec.Close()

@@ -143,7 +143,7 @@ Module Mod_Main
         MsgBox("大変申し訳ございません。アプリケーションでエラーが発生しました。" & vbCrLf & _
                "しばらくお待ちいただいてから、再度ご利用ください。" & vbCrLf & vbCrLf & _
                "改善しない場合は、ヘルプデスクまでお知らせください。", _
-          MsgBoxStyle.Critical Or MsgBoxStyle.Question Or MsgBoxStyle.MsgBoxSetForeground, _
+          MsgBoxStyle.Critical Or MsgBoxStyle.MsgBoxSetForeground, _
                 "アプリケーションエラー")
     End Sub
 

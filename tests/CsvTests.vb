@@ -40,4 +40,25 @@ Public Class CsvTests
                      IO.File.ReadAllLines(IO.Path.Combine(chosen, "4611234560-2-2405.CSV")))
         Assert.Equal({chosen}, Db.Rows("SELECT path FROM T_設定"))
     End Sub
+
+    <Fact>
+    Public Sub ReiwaMonthsCarryTheirEraCode()
+        Dim folder As String = Db.PathOf("csv3")
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        IO.Directory.CreateDirectory(folder)
+        Db.Fresh(Db.Settings.Replace("2012-06-01", "2020-06-01") & "UPDATE T_設定 SET path = '" & folder & "';" &
+                 ReportTests.Claims.Replace("2012-06-01", "2020-06-01").Replace("2012-05-01 00:00:00', 1,", "2019-04-01 00:00:00', 1,").Replace("'2012-05-01 00:00:00', 2, 0, 0", "'2020-05-01 00:00:00', 2, 10, 30"))
+        Dim robot As New Robot(
+            Db.Menu(Function(menu) menu.Cmd_Csv),
+            New Action(Of Form)(Sub(form)
+                                    CType(form, Frm_Csv).Cmd_Reg.PerformClick()
+                                    CType(form, Frm_Csv).Cmd_End.PerformClick()
+                                End Sub),
+            MsgBoxResult.Ok)
+        robot.Run(Sub() Application.Run(New Frm_Menu))
+        Assert.Equal({"1,50205,4611234560,2,2,""テスト医院""",
+                      "2,4611234560,11,50205,6,2,000012345,""山田花子"",3550401,1,06123456,2,3,,1234,3700,43104,12,",
+                      "2,4611234560,11,50205,6,2,000012345,""山田花子"",3550401,1,06123456,2,3,,10,30,50205,,"},
+                     IO.File.ReadAllLines(IO.Path.Combine(folder, "4611234560-2-0205.CSV")))
+    End Sub
 End Class

@@ -31,11 +31,11 @@ Public Class EntryTests
                                         .Cbo_Diagonosis.Focus()
                                         log.Add(.Txt_Recipient.Text)
                                         Type(.Txt_Recipient, "12346")
-                                        Keys(entry, "12346", "24", "06")
+                                        Keys(entry, "12346", "24", "07")
                                         Type(.Txt_Diagonosis_M, "03")
                                         .Txt_City.Focus()
                                         log.Add(.Txt_City.ReadOnly & "," & .Txt_Name.Enabled)
-                                        Type(.Txt_Diagonosis_M, "05")
+                                        Type(.Txt_Diagonosis_M, "06")
                                         .Txt_City.Focus()
                                         log.Add(String.Join(",", .Txt_City.ReadOnly, .Txt_Name.Enabled, .Cbo_Insurance.Text, .Cbo_Hospitalization.Text, .Txt_Treatment.Text, .Lbl_TreatmentName.Text, .Txt_Eda.Text, .Lbl_EditMode.Text, .Lbl_DataAri.Visible))
                                         .Cmd_Reg.PerformClick()
@@ -56,7 +56,7 @@ Public Class EntryTests
                                         Type(.Txt_Payment, "3700")
                                         .Cmd_Reg.PerformClick()
                                         log.Add(.Lbl_EditMode.Text & "," & .Txt_City.Text & "," & .Txt_City.ReadOnly)
-                                        Keys(entry, "12346", "24", "05")
+                                        Keys(entry, "12346", "24", "06")
                                         log.Add(String.Join(",", .Txt_Eda.Text, .Lbl_DataAri.Visible, .Cmd_Link.Enabled, .Txt_Name.Text, .Cbo_BD.Text, .Txt_BD_Y.Text, .Txt_BD_M.Text, .Txt_BD_D.Text, .Cbo_Insurance.Text, .Txt_InsuranceNo.Text, .Txt_Rate.Text, .Txt_PublicPay1.Text))
                                         .Cmd_Can.PerformClick()
                                         log.Add(.Txt_City.Text & "," & .Txt_City.ReadOnly)
@@ -88,7 +88,7 @@ Public Class EntryTests
                       "表示されているデータをキャンセルします。" & vbCr & "よろしいですか？" & vbCr,
                       "終了してもよろしいですか？"}, robot.Messages)
         Assert.Equal({"6|000012346|山田花子|1980-04-01 00:00:00|1|06123459|3|12|"}, Db.Rows("SELECT * FROM T_基本"))
-        Assert.Equal({"6|000012346|2012-05-01 00:00:00|1|1234|3700|2012-06-01 00:00:00|1|06123459|2|3|10|12|"}, Db.Rows("SELECT * FROM T_データ"))
+        Assert.Equal({"6|000012346|2012-06-01 00:00:00|1|1234|3700|2012-06-01 00:00:00|1|06123459|2|3|10|12|"}, Db.Rows("SELECT * FROM T_データ"))
         Assert.Equal({"1|山田花子|06123459|1234|3700"}, Db.Rows("SELECT * FROM WK_データ"))
     End Sub
 End Class

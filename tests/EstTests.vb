@@ -33,8 +33,10 @@ Public Class EstTests
                                         Keyboard.Type(.Txt_Name, "テスト医院")
                                         .Cbo_Insurance.SelectedIndex = 0
                                         .Cbo_Hospitalization.SelectedIndex = 1
+                                        Keyboard.Type(.Txt_Treatment, "99")
+                                        lookup = .Lbl_TreatmentName.Text & "|"
                                         .Txt_Treatment.Text = "1"
-                                        lookup = .Lst_Treatment.Items.Count & "," & .Lbl_TreatmentName.Text & ","
+                                        lookup &= .Lst_Treatment.Items.Count & "," & .Lbl_TreatmentName.Text & ","
                                         .Txt_Treatment.Text = "11"
                                         lookup &= .Lst_Treatment.Items.Count & "," & .Lbl_TreatmentName.Text
                                         .Cmd_Reg.PerformClick()
@@ -58,7 +60,7 @@ Public Class EstTests
         Assert.Equal("[ERR01]点数区分は必ず入力してください。　" & vbCrLf & "[ERR01]機関番号は必ず入力してください。　" & vbCrLf &
                      "[ERR01]名称は必ず入力してください。　" & vbCrLf & "[ERR01]保険種別は必ず入力してください。　" & vbCrLf, robot.Messages(2))
         Assert.Equal("機関名は全角で入力してください" & vbCr, robot.Messages(3))
-        Assert.Equal("9,,1,小児科", lookup)
+        Assert.Equal("|9,,1,小児科", lookup)
         Assert.StartsWith("機関番号が間違っています。", robot.Messages(4))
         Assert.StartsWith("機関番号が変更されたので", robot.Messages(5))
         Assert.Equal(1, kept)

@@ -17,6 +17,12 @@ Public Class StartTests
         Assert.Equal({"請求月更新機能にて、請求月を設定してください。" & vbCr, "設定機能にて、項目を設定してください。" & vbCr}, robot.Messages)
         Assert.Equal("Ver.1.12", label)
         Assert.Null(gbSess)
+
+        ' Type 1 without 店コード: the menu and 入力 warn, and 入力 stays shut.
+        Db.Fresh(Db.Settings & "UPDATE T_設定 SET tencd = NULL;", connect:=False)
+        Dim robot2 As New Robot(MsgBoxResult.Ok, Db.Menu(Function(menu) menu.Cmd_Entry), MsgBoxResult.Ok)
+        robot2.Run(AddressOf Mod_Main.Main)
+        Assert.Equal({"設定機能にて、項目を設定してください。" & vbCr, "設定機能にて、項目を設定してください。" & vbCr}, robot2.Messages)
     End Sub
 
     <Fact>
