@@ -76,6 +76,8 @@ Partial Friend Class Frm_Entry
             If loClick Then
                 loClick = False
             ElseIf Lst_City.Items.Count > 0 Then
+                ' A partial code is completed to the first match, so the code and name agree.
+                Txt_City.Text = Microsoft.VisualBasic.Left(VB6.GetItemString(Lst_City, 0), InStr(VB6.GetItemString(Lst_City, 0), ":") - 1)
                 Lbl_CityName.Text = Mid(VB6.GetItemString(Lst_City, 0), InStr(VB6.GetItemString(Lst_City, 0), ":") + 1)
             Else
                 ' No match at all clears the code, and nothing is locked or loaded.

@@ -1231,8 +1231,9 @@ Friend Class Frm_Menu
                                             '実診療年月
                                             strYmd = "" & wkGengo & Mid(loString(17), 2, 2) & "年" & VB6.Format(Mid(loString(17), 4, 2), "00") & "月"
                                             ' An actual treatment month later than the treatment
-                                            ' month is an error.
-                                            If strTmpYmd < strYmd Then
+                                            ' month, or not a month at all, is an error. The two may
+                                            ' carry different era names, so they are compared as dates.
+                                            If Not IsDate(strYmd) OrElse CDate(strTmpYmd) < CDate(strYmd) Then
                                                 loRErrFlg = True
                                                 Call losubErrlog(2, "実診療年月が未来年月", 0)
                                             ElseIf CDate(strTmpYmd) < #4/1/2012# Then

@@ -21,9 +21,9 @@ Public Class FdCheckTests
                                     CType(menu, Frm_Menu).Cmd_fdChk.PerformClick()
                                     IO.File.WriteAllLines(csv, {"1,42405,4611234560", Detail.Replace("2,4611234560,", "2,4611234567,"), Detail.Replace(",42405,6,", ",42407,6,"), Detail.Replace(",3550401,", ",,"), Detail.Replace("2,4611234560,", "2,4611234567,").Replace(",1234,", ",12a4,")})
                                     CType(menu, Frm_Menu).Cmd_fdChk.PerformClick()
-                                    ' A 令和 request month, and a header with a blank count.
+                                    ' A 令和 request month with a claim of 平成31年4月, and a header with a blank count.
                                     Db.Exec("UPDATE T_設定 SET request = '2020-06-01 00:00:00'")
-                                    IO.File.WriteAllLines(IO.Path.Combine(drive, "4611234560-2-0205.CSV"), {Header.Replace("42405", "50205").Replace(",1,", ",,"), Detail.Replace("42405", "50205")})
+                                    IO.File.WriteAllLines(IO.Path.Combine(drive, "4611234560-2-0205.CSV"), {Header.Replace("42405", "50205").Replace(",1,", ",,"), Detail.Replace("42405", "50205"), Detail.Replace("42405", "50205").Replace(",50205,12,", ",43104,12,")})
                                     CType(menu, Frm_Menu).Cmd_fdChk.PerformClick()
                                     CType(menu, Frm_Menu).Cmd_End.PerformClick()
                                 End Sub),
