@@ -66,9 +66,8 @@ Friend Class Frm_Demand
             wkMsg = ""
             wkMsg = wkMsg + "請求月が、平成24年4月以前のものは入力できません。　" & vbCr
             MsgBox(wkMsg, MsgBoxStyle.Critical, "確認")
-            ' In an OLE colour the low byte is red, so &HFF paints the field red.
-            Txt_Year.BackColor = ColorTranslator.FromOle(&HFF)
-            Txt_Month.BackColor = ColorTranslator.FromOle(&HFF)
+            Txt_Year.BackColor = ColorTranslator.FromOle(COM_RED)
+            Txt_Month.BackColor = ColorTranslator.FromOle(COM_RED)
             Txt_Year.Focus()
             Exit Sub
         End If
@@ -426,7 +425,7 @@ L_ERR:
             Call lofncComMessageArray("ERR01", szMsgAry, False, "年", "")
 
             Call losubCheckFirstErr(typ_FirstErr, Txt_Year, "ERR01", "年", "")
-            Txt_Year.BackColor = ColorTranslator.FromOle(&HFF)
+            Txt_Year.BackColor = ColorTranslator.FromOle(COM_RED)
 
             iErrFlg = 1
 
@@ -443,7 +442,7 @@ L_ERR:
             Call lofncComMessageArray("ERR01", szMsgAry, False, "月", "")
 
             Call losubCheckFirstErr(typ_FirstErr, Txt_Month, "ERR01", "月", "")
-            Txt_Month.BackColor = ColorTranslator.FromOle(&HFF)
+            Txt_Month.BackColor = ColorTranslator.FromOle(COM_RED)
 
             iErrFlg = 1
             ' Only a missing month blocks the range check below. A missing year does not.
@@ -465,7 +464,7 @@ L_ERR:
                 Call lofncComMessageArray("ERR02", szMsgAry, False, "月", "")
 
                 Call losubCheckFirstErr(typ_FirstErr, Txt_Month, "ERR02", "月", "")
-                Txt_Month.BackColor = ColorTranslator.FromOle(&HFF)
+                Txt_Month.BackColor = ColorTranslator.FromOle(COM_RED)
 
                 iErrFlg = 1
             Else
@@ -499,8 +498,8 @@ L_ERR:
 
                 Call losubCheckFirstErr(typ_FirstErr, Txt_Year, "ERR02", "請求月", "")
 
-                Txt_Year.BackColor = ColorTranslator.FromOle(&HFF)
-                Txt_Month.BackColor = ColorTranslator.FromOle(&HFF)
+                Txt_Year.BackColor = ColorTranslator.FromOle(COM_RED)
+                Txt_Month.BackColor = ColorTranslator.FromOle(COM_RED)
                 iErrFlg = 1
             Else
 

@@ -35,7 +35,7 @@ Partial Friend Class Frm_Entry
         ' Quotes are doubled so the typed text stays inside the literal. The DAO "*" wildcard
         ' makes this a prefix match, so typing "1" lists every code starting with 1.
         SQL = "SELECT * FROM T_市町村 Where (T_市町村.code) Like '" & Replace(mySTR, "'", "''") & "*'"
-        lofncSetComboRet = lofncSetCombo((SQL), Lst_City)
+        lofncSetComboRet = lofncSetCombo(SQL, Lst_City)
         If Not lofncSetComboRet Then
             '該当データなし
         ElseIf Not loClick And Lst_City.Items.Count = 1 Then
@@ -117,7 +117,7 @@ No_Data:
             Lst_Treatment.Items.RemoveAt(0)
         End While
         SQL = "SELECT * FROM T_診療科 Where (T_診療科.code) Like '" & Replace(mySTR, "'", "''") & "*'"
-        lofncSetComboRet = lofncSetCombo((SQL), Lst_Treatment)
+        lofncSetComboRet = lofncSetCombo(SQL, Lst_Treatment)
         If Not lofncSetComboRet Then 'データなし
         ElseIf Not loClick And Lst_Treatment.Items.Count = 1 Then 'データ該当１件
             Lbl_TreatmentName.Text = Mid(VB6.GetItemString(Lst_Treatment, 0), InStr(VB6.GetItemString(Lst_Treatment, 0), ":") + 1)        '一件のみならば自動表示
@@ -183,31 +183,31 @@ No_Data:
         ' The function returns False unless every step below completes.
         lofncKeyLock = False
 
-        txt_city.ReadOnly = wkFlg
-        txt_recipient.ReadOnly = wkFlg
+        Txt_City.ReadOnly = wkFlg
+        Txt_Recipient.ReadOnly = wkFlg
 
         If wkFlg = True Then
             ' A ComboBox has no ReadOnly, so it is disabled instead.
-            CBO_DIAGONOSIS.Enabled = False
+            Cbo_Diagonosis.Enabled = False
         Else
-            CBO_DIAGONOSIS.Enabled = True
+            Cbo_Diagonosis.Enabled = True
         End If
-        txt_Diagonosis_Y.ReadOnly = wkFlg
-        txt_Diagonosis_M.ReadOnly = wkFlg
+        Txt_Diagonosis_Y.ReadOnly = wkFlg
+        Txt_Diagonosis_M.ReadOnly = wkFlg
 
-        txt_city.ReadOnly = wkFlg
-        txt_recipient.ReadOnly = wkFlg
-        txt_Diagonosis_Y.ReadOnly = wkFlg
-        txt_Diagonosis_M.ReadOnly = wkFlg
+        Txt_City.ReadOnly = wkFlg
+        Txt_Recipient.ReadOnly = wkFlg
+        Txt_Diagonosis_Y.ReadOnly = wkFlg
+        Txt_Diagonosis_M.ReadOnly = wkFlg
 
 
-        txt_city.BackColor = FromOleColor(wkColor)
+        Txt_City.BackColor = FromOleColor(wkColor)
         Txt_Recipient.BackColor = FromOleColor(wkColor)
-        CBO_DIAGONOSIS.BackColor = FromOleColor(wkColor)
+        Cbo_Diagonosis.BackColor = FromOleColor(wkColor)
         Txt_Diagonosis_Y.BackColor = FromOleColor(wkColor)
         Txt_Diagonosis_M.BackColor = FromOleColor(wkColor)
 
-        txt_city.BackColor = FromOleColor(wkColor)
+        Txt_City.BackColor = FromOleColor(wkColor)
         Txt_Recipient.BackColor = FromOleColor(wkColor)
         Txt_Diagonosis_Y.BackColor = FromOleColor(wkColor)
         Txt_Diagonosis_M.BackColor = FromOleColor(wkColor)

@@ -360,8 +360,8 @@ PROC_ERR:
 		If KeyCode = System.Windows.Forms.Keys.Return Then
 			' Enter moves focus using the control list built in Frm_Entry_Load.
 			Call losubNextfocus(Me, loControlName, loCNT)
-		ElseIf KeyCode = 40 Then 
-		ElseIf KeyCode = 38 Then 
+		ElseIf KeyCode = System.Windows.Forms.Keys.Down Then 
+		ElseIf KeyCode = System.Windows.Forms.Keys.Up Then 
 		End If
 	End Sub
 	

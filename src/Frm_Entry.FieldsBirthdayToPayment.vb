@@ -36,9 +36,9 @@ Partial Friend Class Frm_Entry
 
         ' Backspace passes and digits pass. Enter and every other key become Chr(0) with Handled
         ' set, so nothing is inserted.
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -59,7 +59,7 @@ Partial Friend Class Frm_Entry
 
     Private Sub Txt_BD_D_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txt_BD_D.Leave
         ' Pads a single digit, so "5" becomes "05", before the numeric check reads the text.
-        Txt_BD_D.Text = VB6.Format((Txt_BD_D.Text), "00")
+        Txt_BD_D.Text = VB6.Format(Txt_BD_D.Text, "00")
         lofncCheckNumeric(Txt_BD_D, "生年月日")
     End Sub
 
@@ -71,9 +71,9 @@ Partial Friend Class Frm_Entry
     Private Sub Txt_BD_M_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_BD_M.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -93,7 +93,7 @@ Partial Friend Class Frm_Entry
     End Sub
 
     Private Sub Txt_BD_M_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txt_BD_M.Leave
-        Txt_BD_M.Text = VB6.Format((Txt_BD_M.Text), "00")
+        Txt_BD_M.Text = VB6.Format(Txt_BD_M.Text, "00")
         lofncCheckNumeric(Txt_BD_M, "生年月日")
     End Sub
 
@@ -105,9 +105,9 @@ Partial Friend Class Frm_Entry
     Private Sub Txt_BD_Y_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_BD_Y.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -128,16 +128,16 @@ Partial Friend Class Frm_Entry
     End Sub
 
     Private Sub Txt_BD_Y_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txt_BD_Y.Leave
-        Txt_BD_Y.Text = VB6.Format((Txt_BD_Y.Text), "00")
+        Txt_BD_Y.Text = VB6.Format(Txt_BD_Y.Text, "00")
         lofncCheckNumeric(Txt_BD_Y, "生年月日")
     End Sub
 
     Private Sub Txt_City_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_City.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -172,8 +172,8 @@ Partial Friend Class Frm_Entry
     Private Sub Txt_Diagonosis_M_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_Diagonosis_M.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Chr(KeyAscii) Like "[0-9]" Then
@@ -203,7 +203,7 @@ Partial Friend Class Frm_Entry
     End Sub
 
     Private Sub Txt_Diagonosis_M_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txt_Diagonosis_M.Leave
-        Txt_Diagonosis_M.Text = VB6.Format((Txt_Diagonosis_M.Text), "00")
+        Txt_Diagonosis_M.Text = VB6.Format(Txt_Diagonosis_M.Text, "00")
     End Sub
 
     ''' <summary>
@@ -333,8 +333,8 @@ EventExitSub:
     Private Sub Txt_Diagonosis_Y_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_Diagonosis_Y.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -358,7 +358,7 @@ EventExitSub:
 
     Private Sub Txt_Diagonosis_Y_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Txt_Diagonosis_Y.Leave
         ' Pads the year to two digits on leaving, so "5" becomes "05".
-        Txt_Diagonosis_Y.Text = VB6.Format((Txt_Diagonosis_Y.Text), "00")
+        Txt_Diagonosis_Y.Text = VB6.Format(Txt_Diagonosis_Y.Text, "00")
     End Sub
 
     Private Sub Txt_Diagonosis_Y_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles Txt_Diagonosis_Y.Validating
@@ -457,9 +457,9 @@ EventExitSub:
     Private Sub Txt_InsuranceNo_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_InsuranceNo.KeyPress
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
 
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         ElseIf Chr(KeyAscii) Like "[0-9]" Then
 
@@ -489,9 +489,9 @@ EventExitSub:
 
         ' Any character is accepted here except Enter. The full-width rule is only checked on
         ' Leave.
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         End If
         eventArgs.KeyChar = VB.Chr(KeyAscii)
@@ -531,9 +531,9 @@ EventExitSub:
         Dim KeyAscii As Short = VB.Asc(eventArgs.KeyChar)
         Dim Num As Short
 
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
 
-        ElseIf KeyAscii = 13 Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Chr(KeyAscii) Like "[0-9]" Then

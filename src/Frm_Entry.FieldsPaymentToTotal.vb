@@ -34,8 +34,8 @@ Partial Friend Class Frm_Entry
     Private Sub Txt_PublicPay1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_PublicPay1.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Backspace passes. Enter is swallowed, and any other non-digit is rejected.
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Not Chr(KeyAscii) Like "[0-9]" Then
@@ -71,8 +71,8 @@ Partial Friend Class Frm_Entry
 
     Private Sub Txt_PublicPay2_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_PublicPay2.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Not Chr(KeyAscii) Like "[0-9]" Then
@@ -126,8 +126,8 @@ Partial Friend Class Frm_Entry
 
     Private Sub Txt_Rate_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_Rate.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Not Chr(KeyAscii) Like "[0-9]" Then
@@ -169,7 +169,7 @@ Partial Friend Class Frm_Entry
     Private Sub Txt_Recipient_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Txt_Recipient.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' There is no Enter branch here, so Enter fails the digit test and is swallowed too.
-        If KeyAscii = 8 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
         Else
             If Not Chr(KeyAscii) Like "[0-9]" Then
                 KeyAscii = 0
@@ -244,8 +244,8 @@ Partial Friend Class Frm_Entry
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         Dim lnCnt As Short
 
-        If KeyAscii = 8 Then
-        ElseIf KeyAscii = 13 Then
+        If KeyAscii = System.Windows.Forms.Keys.Back Then
+        ElseIf KeyAscii = System.Windows.Forms.Keys.Return Then
             KeyAscii = 0
         Else
             If Not Chr(KeyAscii) Like "[0-9]" Then

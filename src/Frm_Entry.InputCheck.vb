@@ -44,9 +44,8 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_Name.Text) Or Trim(Txt_Name.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "氏名", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_Name, "ERR01", "氏名", "")
-            ' OLE colour &HFF is pure red. This red-highlight pattern repeats for every failed
-            ' field below.
-            Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            ' This red-highlight pattern repeats for every failed field below.
+            Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_Name)
@@ -62,7 +61,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_BD_Y.Text) Or Trim(Txt_BD_Y.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "生年月日(年)", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_BD_Y, "ERR01", "生年月日(年)", "")
-            Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
 
             ' Despite its name this is a Boolean. It is set when any birth date part is blank so
@@ -75,7 +74,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_BD_M.Text) Or Trim(Txt_BD_M.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "生年月日(月)", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_BD_M, "ERR01", "生年月日(月)", "")
-            Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
 
             szDiagDate = True
@@ -86,7 +85,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_BD_D.Text) Or Trim(Txt_BD_D.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "生年月日(日)", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_BD_D, "ERR01", "生年月日(日)", "")
-            Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
 
             szDiagDate = True
@@ -103,9 +102,9 @@ Partial Friend Class Frm_Entry
             If Not IsDate(szDateWork) Then
                 Call lofncComMessageArray("ERR02", szMsgAry, False, "生年月日", "")
                 Call losubCheckFirstErr(typ_FirstErr, Txt_BD_Y, "ERR02", "生年月日", "")
-                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
                 iErrFlg = 1
 
                 szDiagDate = True
@@ -127,9 +126,9 @@ Partial Friend Class Frm_Entry
             If VB6.Format(szDateWork, "yyyy/mm") > szReqWork Then
                 Call lofncComMessageArray("ERR03", szMsgAry, False, "生年月日", "")
                 Call losubCheckFirstErr(typ_FirstErr, Txt_BD_Y, "ERR03", "生年月日", "")
-                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
                 iErrFlg = 1
             Else
                 Call losubEntRepaint(Me, Txt_BD_Y)
@@ -152,9 +151,9 @@ Partial Friend Class Frm_Entry
             If VB6.Format(szDiagFrom, "yyyy/mm") < VB6.Format(szDateWork, "yyyy/mm") Then
                 Call lofncComMessageArray("ERR06", szMsgAry, False, "", "")
                 Call losubCheckFirstErr(typ_FirstErr, Txt_BD_Y, "ERR06", "", "")
-                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+                Txt_BD_Y.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_M.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+                Txt_BD_D.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
                 iErrFlg = 1
             ElseIf VB6.Format(szDateWork, "yyyy/mm") <= VB6.Format(Txt_Request.Text, "yyyy/mm") Then
                 ' A birth month after the claim month keeps its red from the check above.
@@ -169,7 +168,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Cbo_Insurance.Text) Or Trim(Cbo_Insurance.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "保険", "")
             Call losubCheckFirstErr(typ_FirstErr, Cbo_Insurance, "ERR01", "保険", "")
-            Cbo_Insurance.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Cbo_Insurance.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Cbo_Insurance)
@@ -179,7 +178,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_InsuranceNo.Text) Or Trim(Txt_InsuranceNo.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "保険者番号", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_InsuranceNo, "ERR01", "保険者番号", "")
-            Txt_InsuranceNo.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_InsuranceNo.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_InsuranceNo)
@@ -189,7 +188,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_Rate.Text) Or Trim(Txt_Rate.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "割合", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_Rate, "ERR01", "割合", "")
-            Txt_Rate.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_Rate.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_Rate)
@@ -199,13 +198,13 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_Total.Text) Or Trim(Txt_Total.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, Lbl_Mark.Text, "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_Total, "ERR01", Lbl_Mark.Text, "")
-            Txt_Total.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_Total.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
             'UPGRADE_WARNING: 型 Double のオーバーフローをチェックできません。
         ElseIf CDec(Txt_Total.Text) > "2,147,483,647" Then
             Call lofncComMessageArray("ERR05", szMsgAry, False, Lbl_Mark.Text, "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_Total, "ERR05", Lbl_Mark.Text, "")
-            Txt_Total.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_Total.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_Total)
@@ -217,7 +216,7 @@ Partial Friend Class Frm_Entry
         If IsDBNull(Txt_Payment.Text) Or Trim(Txt_Payment.Text) = "" Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "自己負担支払額", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_Payment, "ERR01", "自己負担支払額", "")
-            Txt_Payment.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_Payment.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_Payment)
@@ -229,7 +228,7 @@ Partial Friend Class Frm_Entry
         If Len(Txt_PublicPay1.Text) >= 3 Then
             Call lofncComMessageArray("ERR01", szMsgAry, False, "公費1", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay1, "ERR01", "公費1", "")
-            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_PublicPay1)
@@ -239,7 +238,7 @@ Partial Friend Class Frm_Entry
         If Not IsDBNull(Txt_PublicPay1.Text) And Txt_PublicPay1.Text <> "" And Not IsNumeric(Txt_PublicPay1.Text) Then
             Call lofncComMessageArray("ERR02", szMsgAry, False, "公費1", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay1, "ERR02", "公費1", "")
-            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         ElseIf Len(Txt_PublicPay1.Text) < 3 Then
             Call losubEntRepaint(Me, Txt_PublicPay1)
@@ -251,7 +250,7 @@ Partial Friend Class Frm_Entry
         If Len(Txt_PublicPay2.Text) >= 3 Then
             Call lofncComMessageArray("ERR02", szMsgAry, False, "公費2", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay2, "ERR02", "公費2", "")
-            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         Else
             Call losubEntRepaint(Me, Txt_PublicPay2)
@@ -261,7 +260,7 @@ Partial Friend Class Frm_Entry
         If Not IsDBNull(Txt_PublicPay2.Text) And Txt_PublicPay2.Text <> "" And Not IsNumeric(Txt_PublicPay2.Text) Then
             Call lofncComMessageArray("ERR02", szMsgAry, False, "公費2", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay2, "ERR02", "公費2", "")
-            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         ElseIf Len(Txt_PublicPay2.Text) < 3 Then
             Call losubEntRepaint(Me, Txt_PublicPay2)
@@ -271,8 +270,8 @@ Partial Friend Class Frm_Entry
         If (IsDBNull(Txt_PublicPay1.Text) Or Txt_PublicPay1.Text = "") And ((Not IsDBNull(Txt_PublicPay2.Text)) And Txt_PublicPay2.Text <> "") Then
             Call lofncComMessageArray("ERR02", szMsgAry, False, "公費2", "")
             Call losubCheckFirstErr(typ_FirstErr, Txt_PublicPay2, "ERR02", "公費2", "")
-            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
-            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+            Txt_PublicPay1.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
+            Txt_PublicPay2.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
             iErrFlg = 1
         ElseIf Len(Txt_PublicPay2.Text) < 3 And (Txt_PublicPay2.Text = "" Or IsNumeric(Txt_PublicPay2.Text)) Then
             ' Code 2 keeps the red from its own checks above.

@@ -89,7 +89,7 @@ Partial Friend Class Frm_Entry
 			lstrSQL = ""
 			lstrSQL = lstrSQL & "delete * " & vbCr
 			lstrSQL = lstrSQL & " FROM WK_データ" & vbCr
-			gbSess.Execute((lstrSQL))
+			gbSess.Execute(lstrSQL)
 			
 			'ワークテーブル初期化
 			lstrSQL = ""

@@ -697,7 +697,7 @@ Cmd_End_Click_err:
 		If Cbo_Type.SelectedIndex < 0 Then
 			Call lofncComMessageArray("ERR01", szMsgAry, False, "機関種別", "")
 			Call losubCheckFirstErr(typ_FirstErr, Cbo_Type, "ERR01", "機関種別", "")
-			Cbo_Type.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+			Cbo_Type.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 			Cbo_Type.Focus()
 			iErrFlg = 1
 		Else
@@ -719,7 +719,7 @@ Cmd_End_Click_err:
 				Call lofncComMessageArray("ERR01", szMsgAry, False, "県区分", "")
 				Call losubCheckFirstErr(typ_FirstErr, Txt_No_Pref, "ERR01", "県区分", "")
 				Txt_No_Pref.Focus()
-				Txt_No_Pref.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+				Txt_No_Pref.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 				iErrFlg = 1
 			Else
 				Call losubEntRepaint(Me, Txt_No_Pref)
@@ -730,7 +730,7 @@ Cmd_End_Click_err:
 				Call lofncComMessageArray("ERR01", szMsgAry, False, "点数区分", "")
 				Call losubCheckFirstErr(typ_FirstErr, Txt_No_Mark, "ERR01", "点数区分", "")
 				Txt_No_Mark.Focus()
-				Txt_No_Mark.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+				Txt_No_Mark.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 				iErrFlg = 1
 			Else
 				Call losubEntRepaint(Me, Txt_No_Mark)
@@ -741,7 +741,7 @@ Cmd_End_Click_err:
 				Call lofncComMessageArray("ERR01", szMsgAry, False, "機関番号", "")
 				Call losubCheckFirstErr(typ_FirstErr, Txt_No, "ERR01", "機関番号", "")
 				Txt_No.Focus()
-				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 				iErrFlg = 1
 			Else
 				Call losubEntRepaint(Me, Txt_No)
@@ -753,7 +753,7 @@ Cmd_End_Click_err:
 				Call lofncComMessageArray("ERR01", szMsgAry, False, "機関番号", "")
 				Call losubCheckFirstErr(typ_FirstErr, Txt_No, "ERR01", "機関番号", "")
 				Txt_No.Focus()
-				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+				Txt_No.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 				iErrFlg = 1
 			Else
 				Call losubEntRepaint(Me, Txt_No)
@@ -764,7 +764,7 @@ Cmd_End_Click_err:
 				Call lofncComMessageArray("ERR01", szMsgAry, False, "枝番号", "")
 				Call losubCheckFirstErr(typ_FirstErr, Txt_No_Eda, "ERR01", "枝番号", "")
 				Txt_No_Eda.Focus()
-				Txt_No_Eda.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+				Txt_No_Eda.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 				iErrFlg = 1
 			Else
 				Call losubEntRepaint(Me, Txt_No_Eda)
@@ -776,7 +776,7 @@ Cmd_End_Click_err:
 			Call lofncComMessageArray("ERR01", szMsgAry, False, "名称", "")
 			Call losubCheckFirstErr(typ_FirstErr, Txt_Name, "ERR01", "名称", "")
 			Txt_Name.Focus()
-			Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+			Txt_Name.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 			iErrFlg = 1
 		Else
 			Call losubEntRepaint(Me, Txt_Name)
@@ -787,7 +787,7 @@ Cmd_End_Click_err:
 		If Cbo_Insurance.SelectedIndex < 0 Then
 			Call lofncComMessageArray("ERR01", szMsgAry, False, "保険種別", "")
 			Call losubCheckFirstErr(typ_FirstErr, Cbo_Insurance, "ERR01", "保険種別", "")
-			Cbo_Insurance.BackColor = System.Drawing.ColorTranslator.FromOle(&HFF)
+			Cbo_Insurance.BackColor = System.Drawing.ColorTranslator.FromOle(COM_RED)
 			Cbo_Insurance.Focus()
 			iErrFlg = 1
 		Else

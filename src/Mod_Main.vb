@@ -117,7 +117,7 @@ Module Mod_Main
 
 		Finally
 			If pr IsNot Nothing Then
-				CType(pr, IDisposable).Dispose()
+				pr.Dispose()
 			End If
 		End Try
 
@@ -603,7 +603,6 @@ Com_GetErrMsgInfo_err:
 
         losubChkZenkaku = False
         For i = 1 To Len(wkChkStr)
-            Dim temp As String = Mid(wkChkStr, i, 1)
             If (wkEncoding.GetByteCount(Mid(wkChkStr, i, 1)) = 1) Then
                 Exit Function
             End If
