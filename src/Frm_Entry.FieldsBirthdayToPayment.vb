@@ -248,9 +248,10 @@ Partial Friend Class Frm_Entry
             loDay = True
             GoTo EventExitSub
         End If
-        ' Compared against the claim month itself, as in the year field's check, so a treatment
-        ' month equal to the claim month passes.
         RequestDate = VB6.Format(Txt_Request.Text, "yyyy/mm")
+        ' Compared against the month before the claim month. For a claim month of 2015/06,
+        ' RequestDate becomes 2015/05, so a treatment month of 2015/06 counts as future here.
+        RequestDate = VB6.Format(DateAdd(DateInterval.Month, -1, CDate(RequestDate)), "yyyy/mm")
 
         ' Both sides are zero-padded "yyyy/mm" strings, so string order matches date order, for
         ' example "2015/04" < "2015/05".
@@ -274,8 +275,8 @@ Partial Friend Class Frm_Entry
             GoTo EventExitSub
         End If
 
-        ' Months from the treatment month to RequestDate. For 2012/05 against 2015/06 that is 37,
-        ' which asks for Yes/No before going on.
+        ' Months from the treatment month to RequestDate. For 2012/05 against 2015/06 (a claim
+        ' month of 2015/07) that is 37, which asks for Yes/No before going on.
         DateDef = DateDiff(DateInterval.Month, CDate(StrCheck), CDate(RequestDate))
         If DateDef >= 37 Then
             Msg = ""
@@ -394,9 +395,10 @@ EventExitSub:
             GoTo EventExitSub
         End If
 
-        ' This compares against the claim month itself, so a treatment month equal to the claim
-        ' month passes here.
+        ' As in the month field's check, this compares against the month before the claim month,
+        ' so a treatment month equal to the claim month counts as future here.
         RequestDate = VB6.Format(Txt_Request.Text, "yyyy/mm")
+        RequestDate = VB6.Format(DateAdd(DateInterval.Month, -1, CDate(RequestDate)), "yyyy/mm")
 
         If VB6.Format(StrCheck, "yyyy/mm") > RequestDate Then
             Msg = ""
@@ -418,8 +420,8 @@ EventExitSub:
             GoTo EventExitSub
         End If
 
-        ' Months from the treatment month to the claim month. For 2012/05 against 2015/06 that is
-        ' 37.
+        ' Months from the treatment month to the month before the claim month. For 2012/05
+        ' against 2015/06 (a claim month of 2015/07) that is 37.
         DateDef = DateDiff(DateInterval.Month, CDate(StrCheck), CDate(RequestDate))
 
         If DateDef >= 37 Then

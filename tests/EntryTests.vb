@@ -31,11 +31,11 @@ Public Class EntryTests
                                         .Cbo_Diagonosis.Focus()
                                         log.Add(.Txt_Recipient.Text)
                                         Type(.Txt_Recipient, "12346")
-                                        Keys(entry, "12346", "24", "07")
+                                        Keys(entry, "12346", "24", "06")
                                         Type(.Txt_Diagonosis_M, "03")
                                         .Txt_City.Focus()
                                         log.Add(.Txt_City.ReadOnly & "," & .Txt_Name.Enabled)
-                                        Type(.Txt_Diagonosis_M, "06")
+                                        Type(.Txt_Diagonosis_M, "05")
                                         .Txt_City.Focus()
                                         log.Add(String.Join(",", .Txt_City.ReadOnly, .Txt_Name.Enabled, .Cbo_Insurance.Text, .Cbo_Hospitalization.Text, .Txt_Treatment.Text, .Lbl_TreatmentName.Text, .Txt_Eda.Text, .Lbl_EditMode.Text, .Lbl_DataAri.Visible))
                                         .Cmd_Reg.PerformClick()
@@ -56,10 +56,17 @@ Public Class EntryTests
                                         Type(.Txt_Payment, "3700")
                                         .Cmd_Reg.PerformClick()
                                         log.Add(.Lbl_EditMode.Text & "," & .Txt_City.Text & "," & .Txt_City.ReadOnly)
-                                        Keys(entry, "12346", "24", "06")
+                                        Keys(entry, "12346", "24", "05")
                                         log.Add(String.Join(",", .Txt_Eda.Text, .Lbl_DataAri.Visible, .Cmd_Link.Enabled, .Txt_Name.Text, .Cbo_BD.Text, .Txt_BD_Y.Text, .Txt_BD_M.Text, .Txt_BD_D.Text, .Cbo_Insurance.Text, .Txt_InsuranceNo.Text, .Txt_Rate.Text, .Txt_PublicPay1.Text))
                                         .Cmd_Can.PerformClick()
                                         log.Add(.Txt_City.Text & "," & .Txt_City.ReadOnly)
+                                        Type(.Txt_City, "6")
+                                        Type(.Txt_Recipient, "12346")
+                                        .Cbo_Diagonosis.Focus()
+                                        .Cbo_Diagonosis.SelectedIndex = 3
+                                        Type(.Txt_Diagonosis_M, "06")
+                                        Type(.Txt_Diagonosis_Y, "24")
+                                        log.Add(.Txt_City.ReadOnly)
                                         .Cmd_End.PerformClick()
                                     End With
                                 End Sub),
@@ -67,12 +74,12 @@ Public Class EntryTests
             MsgBoxResult.Yes, MsgBoxResult.Ok,
             MsgBoxResult.Yes, MsgBoxResult.No,
             MsgBoxResult.Yes, MsgBoxResult.Ok,
-            MsgBoxResult.Yes, MsgBoxResult.Yes)
+            MsgBoxResult.Yes, MsgBoxResult.Ok, MsgBoxResult.Ok, MsgBoxResult.Yes)
         robot.Run(Sub() Application.Run(New Frm_Menu))
         Assert.Equal({"平成24年06月", "4", "伊佐市", "000012345", "False,False",
                       "True,True,1:社保,2:外来,10,内科,1,新規,False", "True", "3割,1,234",
                       "新規,,False",
-                      "2,True,True,山田花子,3:昭和,55,04,01,1:社保,06123459,3,12", ",False"}, log)
+                      "2,True,True,山田花子,3:昭和,55,04,01,1:社保,06123459,3,12", ",False", "False"}, log)
         Assert.Equal({"受給者番号は正しいですか？" & vbCr & "処理を継続しますか？" & vbCr,
                       "実診療年月に請求月より未来の年月が入力されています。　" & vbCr,
                       "実診療年月が、平成24年3月以前のものは入力できません。　" & vbCr,
@@ -86,9 +93,11 @@ Public Class EntryTests
                       "データを登録します。" & vbCr & "よろしいですか？" & vbCr,
                       "登録が完了しました。" & vbCr,
                       "表示されているデータをキャンセルします。" & vbCr & "よろしいですか？" & vbCr,
+                      "実診療年月に請求月より未来の年月が入力されています。　" & vbCr,
+                      "実診療年月に請求月より未来の年月が入力されています。　" & vbCr,
                       "終了してもよろしいですか？"}, robot.Messages)
         Assert.Equal({"6|000012346|山田花子|1980-04-01 00:00:00|1|06123459|3|12|"}, Db.Rows("SELECT * FROM T_基本"))
-        Assert.Equal({"6|000012346|2012-06-01 00:00:00|1|1234|3700|2012-06-01 00:00:00|1|06123459|2|3|10|12|"}, Db.Rows("SELECT * FROM T_データ"))
+        Assert.Equal({"6|000012346|2012-05-01 00:00:00|1|1234|3700|2012-06-01 00:00:00|1|06123459|2|3|10|12|"}, Db.Rows("SELECT * FROM T_データ"))
         Assert.Equal({"1|山田花子|06123459|1234|3700"}, Db.Rows("SELECT * FROM WK_データ"))
     End Sub
 End Class

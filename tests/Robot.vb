@@ -63,6 +63,7 @@ Public Class Robot
             AddHandler form.VisibleChanged, AddressOf Hidden
             If isMessage Then
                 Messages.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)))
+                Boxes += 1
             End If
             If steps.Count = 0 Then
                 If isMessage Then form.DialogResult = DialogResult.Cancel
